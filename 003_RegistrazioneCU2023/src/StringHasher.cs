@@ -1,0 +1,27 @@
+using Microsoft.VisualBasic;
+using System.Windows.Forms;
+using System.Security.Cryptography;
+using SKeyLicenzaCU2023;
+using System.Runtime.CompilerServices;
+
+
+	/// <summary>
+	/// 32-bit FNV-1a string hash; a null string yields the offset basis 2166136261 unchanged.
+	/// </summary>
+	internal static class StringHasher
+	{
+		internal static uint ComputeStringHash(string s)
+		{
+			uint num = 2166136261u;
+			if (s != null)
+			{
+				int i = 0;
+				while (i < s.Length)
+				{
+					num = (s[i] ^ num) * 16777619u;
+					i++;
+				}
+			}
+			return num;
+		}
+	}
