@@ -13,6 +13,527 @@ Imports DevExpress.Pdf.Drawing
 Partial Public Class clsStampaModelloOrdinario
 
     ''' <summary>
+    ''' Draws the G1 page of one module onto the last page of the 4.pdf template and saves it.
+    ''' Dato is read by fixed index up to 166, so it needs at least 167 elements or an
+    ''' IndexOutOfRangeException is thrown. Dato is rewritten in place, so the caller's array
+    ''' afterwards holds the blanked, cross and padded values instead of the raw ones.
+    ''' </summary>
+    Public Sub CreaFoglio4(Dato() As String, PROGRESSIVO As String, MODULO As String, CF As String)
+        Dim documentProcessor As PdfDocumentProcessor
+
+        documentProcessor = New PdfDocumentProcessor()
+        ' PathModelli must already point at the folder holding 4.pdf, because the file name is
+        ' appended after a backslash.
+        documentProcessor.LoadDocument(PathModelli & "\4.pdf")
+
+        Dim MODULO1 = ""
+        Dim MODULO2 = ""
+        Dim graphics As PdfGraphics = documentProcessor.CreateGraphics()
+
+        Dim pages As IList(Of PdfPage) = documentProcessor.Document.Pages
+        ' Text goes on the last page of the template, so adding pages to 4.pdf moves the output to
+        ' the new last page.
+        Dim page As PdfPage = pages(pages.Count - 1)
+
+        ' Brushes.Black is a shared SolidBrush, so the cast always succeeds.
+        Dim solidBrush As SolidBrush = CType(Brushes.Black, SolidBrush)
+        Dim Carattere As Font
+
+        ' Amounts are right-aligned by padding, which only lines up in a fixed-width font like
+        ' Lucida Console. Changing the font or size breaks the alignment.
+        Carattere = New Font("Lucida Console", 8, FontStyle.Regular)
+
+
+        Dim pf, p As PointF
+        pf = New PointF()
+        p = New PointF()
+
+        ' The header uses the same positions as the other module pages (5.pdf), so the tax code
+        ' and form number sit in the same place on every page of a module.
+        pf = New PointF(128, 27)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        ' The tax code is drawn as passed, with no length or format check.
+        graphics.DrawString(CF, Carattere, solidBrush, p)
+
+        ' A two-character form number fills both boxes. A single character goes in the right box
+        ' at x 560, so it reads as right-aligned. An empty or longer value draws nothing.
+        If Len(MODULO) = 2 Then
+            MODULO1 = Mid(MODULO, 1, 1)
+            MODULO2 = Mid(MODULO, 2, 1)
+
+            pf = New PointF(544, 27)
+            p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+            graphics.DrawString(MODULO1, Carattere, solidBrush, p)
+
+            pf = New PointF(560, 27)
+            p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+            graphics.DrawString(MODULO2, Carattere, solidBrush, p)
+        ElseIf Len(MODULO) = 1 Then
+            MODULO1 = Mid(MODULO, 1, 1)
+
+            pf = New PointF(560, 27)
+            p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+            graphics.DrawString(MODULO1, Carattere, solidBrush, p)
+        End If
+
+
+        ' The zero checks compare against the raw "0", so they must run before FormattaADestra and
+        ' DaBooleanAX rewrite the same entries. 6, 7 and 11 are blanked as on the sintetico's G1
+        ' page. 75, 85, 141, 143, 151 and 153 are codes like 275, 285, 341, 343 and 351 on the 5.pdf
+        ' page. All of these are blanked but not padded, so they are drawn exactly as received.
+        If Dato(6) = "0" Then Dato(6) = ""
+        If Dato(7) = "0" Then Dato(7) = ""
+        If Dato(11) = "0" Then Dato(11) = ""
+        If Dato(75) = "0" Then Dato(75) = ""
+        If Dato(85) = "0" Then Dato(85) = ""
+        If Dato(141) = "0" Then Dato(141) = ""
+        If Dato(143) = "0" Then Dato(143) = ""
+        If Dato(151) = "0" Then Dato(151) = ""
+        If Dato(153) = "0" Then Dato(153) = ""
+
+
+        ' These flags become the cross marks. They must not also go through FormattaADestra.
+        Dato(10) = BasCostanti.DaBooleanAX(Dato(10))
+        Dato(54) = BasCostanti.DaBooleanAX(Dato(54))
+        Dato(55) = BasCostanti.DaBooleanAX(Dato(55))
+        Dato(123) = BasCostanti.DaBooleanAX(Dato(123))
+        Dato(128) = BasCostanti.DaBooleanAX(Dato(128))
+
+        ' The first five amounts use a width of 18, as on the sintetico's G1 page. Every other
+        ' amount uses 11. With Ndec 2, FormattaADestra also turns a zero into a blank.
+        Dato(1) = BasCostanti.FormattaADestra(Dato(1), 18, 2)
+        Dato(2) = BasCostanti.FormattaADestra(Dato(2), 18, 2)
+        Dato(3) = BasCostanti.FormattaADestra(Dato(3), 18, 2)
+        Dato(4) = BasCostanti.FormattaADestra(Dato(4), 18, 2)
+        Dato(5) = BasCostanti.FormattaADestra(Dato(5), 18, 2)
+
+        Dato(12) = BasCostanti.FormattaADestra(Dato(12), 11, 2)
+
+        Dato(21) = BasCostanti.FormattaADestra(Dato(21), 11, 2)
+        Dato(22) = BasCostanti.FormattaADestra(Dato(22), 11, 2)
+        Dato(26) = BasCostanti.FormattaADestra(Dato(26), 11, 2)
+        Dato(27) = BasCostanti.FormattaADestra(Dato(27), 11, 2)
+        Dato(29) = BasCostanti.FormattaADestra(Dato(29), 11, 2)
+        Dato(30) = BasCostanti.FormattaADestra(Dato(30), 11, 2)
+        Dato(31) = BasCostanti.FormattaADestra(Dato(31), 11, 2)
+        Dato(33) = BasCostanti.FormattaADestra(Dato(33), 11, 2)
+        Dato(34) = BasCostanti.FormattaADestra(Dato(34), 11, 2)
+
+        ' 61-64, 71-74, 81-84 and 91-94 are amounts like 261-264 ... 291-294 on the 5.pdf page.
+        Dato(61) = BasCostanti.FormattaADestra(Dato(61), 11, 2)
+        Dato(62) = BasCostanti.FormattaADestra(Dato(62), 11, 2)
+        Dato(63) = BasCostanti.FormattaADestra(Dato(63), 11, 2)
+        Dato(64) = BasCostanti.FormattaADestra(Dato(64), 11, 2)
+        Dato(71) = BasCostanti.FormattaADestra(Dato(71), 11, 2)
+        Dato(72) = BasCostanti.FormattaADestra(Dato(72), 11, 2)
+        Dato(73) = BasCostanti.FormattaADestra(Dato(73), 11, 2)
+        Dato(74) = BasCostanti.FormattaADestra(Dato(74), 11, 2)
+        Dato(81) = BasCostanti.FormattaADestra(Dato(81), 11, 2)
+        Dato(82) = BasCostanti.FormattaADestra(Dato(82), 11, 2)
+        Dato(83) = BasCostanti.FormattaADestra(Dato(83), 11, 2)
+        Dato(84) = BasCostanti.FormattaADestra(Dato(84), 11, 2)
+        Dato(91) = BasCostanti.FormattaADestra(Dato(91), 11, 2)
+        Dato(92) = BasCostanti.FormattaADestra(Dato(92), 11, 2)
+        Dato(93) = BasCostanti.FormattaADestra(Dato(93), 11, 2)
+        Dato(94) = BasCostanti.FormattaADestra(Dato(94), 11, 2)
+
+        Dato(101) = BasCostanti.FormattaADestra(Dato(101), 11, 2)
+        Dato(102) = BasCostanti.FormattaADestra(Dato(102), 11, 2)
+        Dato(111) = BasCostanti.FormattaADestra(Dato(111), 11, 2)
+        Dato(112) = BasCostanti.FormattaADestra(Dato(112), 11, 2)
+
+        Dato(121) = BasCostanti.FormattaADestra(Dato(121), 11, 2)
+        Dato(122) = BasCostanti.FormattaADestra(Dato(122), 11, 2)
+        Dato(124) = BasCostanti.FormattaADestra(Dato(124), 11, 2)
+        Dato(126) = BasCostanti.FormattaADestra(Dato(126), 11, 2)
+        Dato(127) = BasCostanti.FormattaADestra(Dato(127), 11, 2)
+
+        Dato(131) = BasCostanti.FormattaADestra(Dato(131), 11, 2)
+        Dato(132) = BasCostanti.FormattaADestra(Dato(132), 11, 2)
+        Dato(133) = BasCostanti.FormattaADestra(Dato(133), 11, 2)
+
+        Dato(142) = BasCostanti.FormattaADestra(Dato(142), 11, 2)
+        Dato(152) = BasCostanti.FormattaADestra(Dato(152), 11, 2)
+
+        Dato(161) = BasCostanti.FormattaADestra(Dato(161), 11, 2)
+        Dato(162) = BasCostanti.FormattaADestra(Dato(162), 11, 2)
+        Dato(163) = BasCostanti.FormattaADestra(Dato(163), 11, 2)
+        Dato(164) = BasCostanti.FormattaADestra(Dato(164), 11, 2)
+        Dato(165) = BasCostanti.FormattaADestra(Dato(165), 11, 2)
+        Dato(166) = BasCostanti.FormattaADestra(Dato(166), 11, 2)
+
+
+        ' 4.pdf is a blank placeholder page, so the boxes are laid out in slot order on a plain
+        ' grid: columns at x 40, 145, 250, 355 and 460, rows 36 units apart from y 60 to 744. Each
+        ' group of slots starts a row of its own. A change to the template means measuring these
+        ' pairs again.
+        ' Row 1 holds the five wide amounts 1-5, padded to 18 like the sintetico's first row.
+        pf = New PointF(40, 60)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(1), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 60)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(2), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 60)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(3), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 60)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(4), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 60)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(5), Carattere, solidBrush, p)
+
+        ' Row 2: 6 and 7 are drawn as received after the zero blanking above.
+        pf = New PointF(40, 96)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(6), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 96)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(7), Carattere, solidBrush, p)
+
+        ' An empty or unparseable date leaves its day, month and year blank, as in the
+        ' sintetico. Day and month are padded to two digits, e.g. 5 becomes "05".
+        If Len(Dato(8)) > 0 Then
+            If IsDate(Dato(8)) Then
+                pf = New PointF(250, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(Format(CDate(Dato(8)).Day, "00"), Carattere, solidBrush, p)
+
+                pf = New PointF(270, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(Format(CDate(Dato(8)).Month, "00"), Carattere, solidBrush, p)
+
+                pf = New PointF(290, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(CStr(CDate(Dato(8)).Year), Carattere, solidBrush, p)
+            End If
+        End If
+
+        ' Same date split as 8, in the next column.
+        If Len(Dato(9)) > 0 Then
+            If IsDate(Dato(9)) Then
+                pf = New PointF(355, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(Format(CDate(Dato(9)).Day, "00"), Carattere, solidBrush, p)
+
+                pf = New PointF(375, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(Format(CDate(Dato(9)).Month, "00"), Carattere, solidBrush, p)
+
+                pf = New PointF(395, 96)
+                p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+                graphics.DrawString(CStr(CDate(Dato(9)).Year), Carattere, solidBrush, p)
+            End If
+        End If
+
+        ' 10 holds the cross produced earlier, not an amount.
+        pf = New PointF(460, 96)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(10), Carattere, solidBrush, p)
+
+        ' Row 3: 11 is drawn as received after the zero blanking, 12 is an amount. The next row
+        ' resumes at index 21.
+        pf = New PointF(40, 132)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(11), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 132)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(12), Carattere, solidBrush, p)
+
+        ' Rows 4 to 7 hold 21-36, five per row. 23, 24, 25, 28, 32, 35 and 36 are drawn exactly
+        ' as received.
+        pf = New PointF(40, 168)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(21), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 168)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(22), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 168)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(23), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 168)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(24), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 168)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(25), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 204)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(26), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 204)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(27), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 204)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(28), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 204)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(29), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 204)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(30), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 240)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(31), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 240)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(32), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 240)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(33), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 240)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(34), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 240)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(35), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 276)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(36), Carattere, solidBrush, p)
+
+        ' 51 and 52 are drawn exactly as received. 54 and 55 hold the crosses produced earlier.
+        ' 53 is not filled by the caller and has no box.
+        pf = New PointF(40, 312)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(51), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 312)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(52), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 312)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(54), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 312)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(55), Carattere, solidBrush, p)
+
+        ' The groups 61-64, 71-75, 81-85 and 91-94 each get a row of their own, in the same
+        ' columns, so 63, 73, 83, 93 line up under each other.
+        pf = New PointF(40, 348)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(61), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 348)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(62), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 348)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(63), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 348)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(64), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 384)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(71), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 384)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(72), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 384)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(73), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 384)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(74), Carattere, solidBrush, p)
+
+        ' 75 is blanked but not padded.
+        pf = New PointF(460, 384)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(75), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 420)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(81), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 420)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(82), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 420)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(83), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 420)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(84), Carattere, solidBrush, p)
+
+        ' 85 is blanked but not padded.
+        pf = New PointF(460, 420)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(85), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 456)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(91), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 456)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(92), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 456)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(93), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 456)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(94), Carattere, solidBrush, p)
+
+        ' 101, 102, 111 and 112 share one row.
+        pf = New PointF(40, 492)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(101), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 492)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(102), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 492)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(111), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 492)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(112), Carattere, solidBrush, p)
+
+        ' 121-128 take two rows. 123 holds the cross produced earlier and 125 is drawn exactly
+        ' as received.
+        pf = New PointF(40, 528)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(121), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 528)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(122), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 528)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(123), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 528)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(124), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 528)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(125), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 564)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(126), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 564)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(127), Carattere, solidBrush, p)
+
+        ' 128 holds the cross produced earlier, not an amount.
+        pf = New PointF(250, 564)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(128), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 600)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(131), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 600)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(132), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 600)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(133), Carattere, solidBrush, p)
+
+        ' On rows 141-143 and 151-153 the first and third values are blanked but not padded,
+        ' and the middle one is a padded amount.
+        pf = New PointF(40, 636)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(141), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 636)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(142), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 636)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(143), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 672)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(151), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 672)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(152), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 672)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(153), Carattere, solidBrush, p)
+
+        ' 161-166 take two rows, five and one.
+        pf = New PointF(40, 708)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(161), Carattere, solidBrush, p)
+
+        pf = New PointF(145, 708)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(162), Carattere, solidBrush, p)
+
+        pf = New PointF(250, 708)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(163), Carattere, solidBrush, p)
+
+        pf = New PointF(355, 708)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(164), Carattere, solidBrush, p)
+
+        pf = New PointF(460, 708)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(165), Carattere, solidBrush, p)
+
+        pf = New PointF(40, 744)
+        p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
+        graphics.DrawString(Dato(166), Carattere, solidBrush, p)
+
+
+        ' Everything drawn on graphics reaches the page only here, so every DrawString must come
+        ' before this call, and the page must be the same one whose size was used in
+        ' ConvertCoordinates.
+        graphics.AddToPageForeground(page)
+        ' Saving happens after the text is added to the page, otherwise the file would hold the
+        ' bare template.
+        SalvaFile(documentProcessor)
+    End Sub
+
+
+    ''' <summary>
     ''' Draws one page of the return onto the last page of the 5.pdf template and saves it. Dato is
     ''' read by fixed index up to 409, so it needs at least 410 elements or an
     ''' IndexOutOfRangeException is thrown. Dato is rewritten in place, so the caller's array

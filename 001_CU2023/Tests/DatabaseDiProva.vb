@@ -1,0 +1,77 @@
+Imports System.IO
+Imports Mono.Data.Sqlite
+
+''' <summary>
+''' Makes a database from the program's schema script in a folder of its own, and answers the
+''' message boxes that the code under test shows.
+''' </summary>
+Public Class DatabaseDiProva
+    Public ReadOnly Percorso As String
+
+    Public Sub New(Optional ByVal Nome As String = "cu.db")
+        Dim Cartella As String = Path.Combine(Path.GetTempPath(), "cu2023-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Cartella)
+        Percorso = Path.Combine(Cartella, Nome)
+        Esegui(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CU2023.sql")))
+    End Sub
+
+    Public Sub Esegui(ByVal Sql As String, ParamArray Valori() As Object)
+        Using Conn As New SqliteConnection("Data Source=" & Percorso & ";Version=3;")
+            Conn.Open()
+            Using Cmd As New SqliteCommand(Sql, Conn)
+                For i As Integer = 0 To Valori.Length - 1
+                    Cmd.Parameters.AddWithValue("@p" & i, Valori(i))
+                Next
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Public Function Leggi(ByVal Sql As String) As Object
+        Using Conn As New SqliteConnection("Data Source=" & Percorso & ";Version=3;")
+            Conn.Open()
+            Using Cmd As New SqliteCommand(Sql, Conn)
+                Return Cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs Azione while a timer clicks the button Pulsante of every message box that opens, and
+    ''' returns the texts those boxes showed.
+    ''' </summary>
+    Public Shared Function RispondiAiMessaggi(ByVal Pulsante As String, ByVal Azione As Action) As List(Of String)
+        Dim Testi As New List(Of String)
+        Using T As New Timer With {.Interval = 100}
+            AddHandler T.Tick, Sub()
+                                   For Each F As Form In Application.OpenForms
+                                       For Each B As Control In TuttiIControlli(F)
+                                           If TypeOf B Is Button AndAlso B.Text = Pulsante Then
+                                               Testi.Add(F.Text & ": " & TestoDelMessaggio(F))
+                                               CType(B, Button).PerformClick()
+                                               Exit Sub
+                                           End If
+                                       Next
+                                   Next
+                               End Sub
+            T.Start()
+            Azione()
+        End Using
+        Return Testi
+    End Function
+
+    ''' <summary>Mono's message box paints its text, which it keeps in a private field.</summary>
+    Private Shared Function TestoDelMessaggio(ByVal F As Form) As String
+        Return String.Join(" ", F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                           Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(F)))
+    End Function
+
+    Private Shared Function TuttiIControlli(ByVal C As Control) As List(Of Control)
+        Dim Lista As New List(Of Control)
+        For Each Figlio As Control In C.Controls
+            Lista.Add(Figlio)
+            Lista.AddRange(TuttiIControlli(Figlio))
+        Next
+        Return Lista
+    End Function
+End Class
