@@ -114,7 +114,7 @@ Partial Public Class clsStampaModelloOrdinario
         ' Sezione 2° e 6°
         Dato(60) = BasCostanti.FormattaADestra(Dato(60), 11, 2)
         Dato(61) = BasCostanti.FormattaADestra(Dato(61), 11, 2)
-        Dato(63) = BasCostanti.FormattaADestra(Dato(62), 11, 2)
+        Dato(62) = BasCostanti.FormattaADestra(Dato(62), 11, 2)
         Dato(63) = BasCostanti.FormattaADestra(Dato(63), 11, 2)
         Dato(65) = BasCostanti.FormattaADestra(Dato(65), 11, 2)
 

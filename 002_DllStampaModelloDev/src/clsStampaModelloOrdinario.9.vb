@@ -619,7 +619,7 @@ Partial Public Class clsStampaModelloOrdinario
 
         ' Every DrawString on BigliaH must come before this call, which places the drawn content
         ' on pageH7. Text drawn after it would not be on the page when the file is saved.
-        Stampa.AddToPageForeground(pageH7)
+        BigliaH.AddToPageForeground(pageH7)
 
         ' SalvaFile receives the processor after the page content has been added, so the saved
         ' file contains all the fields drawn above.

@@ -105,7 +105,7 @@ Partial Public Class clsStampaModelloSintetico
                 Dato(703) = ""
             End If
             '**********
-            For i As Integer = 1 To 67
+            For i As Integer = 1 To 83
                 Select Case i
                     ' These are the check-mark cells: entry 1 in the first row and the entry at x
                     ' 467 in each later row, every 8 from 10 to 66. Afterwards each one holds "X"
