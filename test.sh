@@ -9,6 +9,7 @@ mkdir -p "$RUN/home" "$RUN/temp"
 # HOME holds the settings that the tests write (Mono keeps them under ~/.mono/registry).
 HOME="$RUN/home" TEMP="$RUN/temp" MONO_IOMAP=all xvfb-run -a mono "$XUNIT" \
   001_CU2023/Tests/bin/Release/net48/CU2023.Tests.dll \
+  002_DllStampaModelloDev/Tests/bin/Release/net48/DllStampaModelloDev.Tests.dll \
   003_RegistrazioneCU2023/Tests/bin/Release/net48/RegistrazioneCU2023.Tests.dll \
   -xml "$RUN/results.xml"
 rc=$?

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -95,5 +96,21 @@ Public Class AvvioTests
         Assert.Contains("Conversioni", String.Join(" ", Messaggi))
         Assert.Equal(1L, Db.Leggi("SELECT COUNT(*) FROM G1 WHERE DB001390 = 0"))
         Assert.True(VerifiEsistenzaCampo("G3", "DB602009"))
+    End Sub
+    <Theory>
+    <InlineData("ORDINARIO", "7.pdf")>
+    <InlineData("SINTETICO", "10.pdf")>
+    Public Sub ConUnModelloMancanteNonStampaELoDiceInUnMessaggio(ByVal Tipo As String, ByVal Modello As String)
+        Prepara()
+        Dim Pdf As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Modelli", StrConv(Tipo, VbStrConv.ProperCase), Modello)
+        File.Move(Pdf, Pdf & ".via")
+        Try
+            Dim Messaggi As List(Of String) = DatabaseDiProva.RispondiAiMessaggi("OK", Sub() basMain.Main({Tipo, "1", "AZ1", "0", "PROGRESSIVO"}))
+
+            Assert.Contains("manca almeno uno dei modelli PDF", Messaggi.Single())
+            Assert.Empty(Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "*.pdf", SearchOption.AllDirectories))
+        Finally
+            File.Move(Pdf & ".via", Pdf)
+        End Try
     End Sub
 End Class

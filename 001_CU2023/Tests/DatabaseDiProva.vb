@@ -27,6 +27,37 @@ Public Class DatabaseDiProva
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Adds a row to Tabella with every column filled, "" for text and 0 for the rest, then sets
+    ''' the given pairs of column and value.
+    ''' </summary>
+    Public Sub Riga(ByVal Tabella As String, ParamArray Coppie() As Object)
+        Dim Valori As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+        Using Conn As New SqliteConnection("Data Source=" & Percorso & ";Version=3;")
+            Conn.Open()
+            Using Cmd As New SqliteCommand("SELECT name, type FROM pragma_table_info(@t)", Conn)
+                Cmd.Parameters.AddWithValue("@t", Tabella)
+                Using Rd As SqliteDataReader = Cmd.ExecuteReader()
+                    While Rd.Read()
+                        Valori(Rd.GetString(0)) = If(Rd.GetString(1) = "TEXT", CObj(""), CObj(0))
+                    End While
+                End Using
+            End Using
+            For i As Integer = 0 To Coppie.Length - 1 Step 2
+                If Not Valori.ContainsKey(Coppie(i)) Then Throw New ArgumentException("Colonna assente: " & Coppie(i))
+                Valori(Coppie(i)) = Coppie(i + 1)
+            Next
+            Dim Nomi As List(Of String) = Valori.Keys.ToList()
+            Using Cmd As New SqliteCommand("INSERT INTO [" & Tabella & "] ([" & String.Join("], [", Nomi) & "]) VALUES (" &
+                                           String.Join(", ", Nomi.Select(Function(n, i) "@p" & i)) & ")", Conn)
+                For i As Integer = 0 To Nomi.Count - 1
+                    Cmd.Parameters.AddWithValue("@p" & i, Valori(Nomi(i)))
+                Next
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     Public Function Leggi(ByVal Sql As String) As Object
         Using Conn As New SqliteConnection("Data Source=" & Percorso & ";Version=3;")
             Conn.Open()
