@@ -97,6 +97,17 @@ Public Class AvvioTests
         Assert.Equal(1L, Db.Leggi("SELECT COUNT(*) FROM G1 WHERE DB001390 = 0"))
         Assert.True(VerifiEsistenzaCampo("G3", "DB602009"))
     End Sub
+
+    <Fact>
+    Public Sub SeIlFileDelDatabaseMancaDiceSoloErroreDiReteODiscoEFinisce()
+        Prepara()
+        SaveSetting("CU2023", "Costanti", "Connessione", Path.Combine(Path.GetTempPath(), "manca", "cu.db"))
+
+        Dim Messaggi As List(Of String) = DatabaseDiProva.RispondiAiMessaggi("OK|Yes", Sub() basMain.Main({}))
+
+        Assert.StartsWith("Errore di rete o disco: ", Messaggi.Single())
+    End Sub
+
     <Theory>
     <InlineData("ORDINARIO", "7.pdf")>
     <InlineData("SINTETICO", "10.pdf")>

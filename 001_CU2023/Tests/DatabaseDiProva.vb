@@ -68,8 +68,8 @@ Public Class DatabaseDiProva
     End Function
 
     ''' <summary>
-    ''' Runs Azione while a timer clicks the button Pulsante of every message box that opens, and
-    ''' returns the texts those boxes showed.
+    ''' Runs Azione while a timer clicks the button Pulsante (or one of "OK|Yes") of every message
+    ''' box that opens, and returns the texts those boxes showed.
     ''' </summary>
     Public Shared Function RispondiAiMessaggi(ByVal Pulsante As String, ByVal Azione As Action) As List(Of String)
         Dim Testi As New List(Of String)
@@ -77,7 +77,7 @@ Public Class DatabaseDiProva
             AddHandler T.Tick, Sub()
                                    For Each F As Form In Application.OpenForms
                                        For Each B As Control In TuttiIControlli(F)
-                                           If TypeOf B Is Button AndAlso B.Text = Pulsante Then
+                                           If TypeOf B Is Button AndAlso Pulsante.Split("|"c).Contains(B.Text) Then
                                                Testi.Add(F.Text & ": " & TestoDelMessaggio(F))
                                                CType(B, Button).PerformClick()
                                                Exit Sub

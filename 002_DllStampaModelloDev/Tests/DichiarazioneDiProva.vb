@@ -53,11 +53,12 @@ Public Class DichiarazioneDiProva
         Return Directory.GetFiles(Cartella, "*.pdf").Except(Prima).Single()
     End Function
 
-    ''' <summary>The text of each page of the PDF, as poppler's pdftotext reads it.</summary>
+    ''' <summary>The text of each page of the PDF, as poppler's pdftotext reads it; it must read every page without an error.</summary>
     Public Shared Function Pagine(ByVal Pdf As String) As List(Of String)
-        Dim Info As New ProcessStartInfo("pdftotext", "-layout """ & Pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Info As New ProcessStartInfo("pdftotext", "-layout """ & Pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using P As Process = Process.Start(Info)
             Dim Testo As String = P.StandardOutput.ReadToEnd()
+            Xunit.Assert.Equal("", P.StandardError.ReadToEnd())
             P.WaitForExit()
             Dim Lista As List(Of String) = Testo.Split(ChrW(12)).ToList()
             Lista.RemoveAt(Lista.Count - 1)

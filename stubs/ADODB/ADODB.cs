@@ -4,6 +4,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
+using System.Runtime.InteropServices;
 using System.Text.RegularExpressions;
 using Mono.Data.Sqlite;
 
@@ -37,7 +38,16 @@ namespace ADODB
             if (string.IsNullOrEmpty(file)) throw new ArgumentException("Data Source missing from the connection string.");
             // Jet opens only an existing database file.
             Native = new SqliteConnection("Data Source=" + file + ";Version=3;FailIfMissing=True;");
-            Native.Open();
+            try
+            {
+                Native.Open();
+                using (var cmd = new SqliteCommand("SELECT 1 FROM sqlite_master LIMIT 1", Native)) cmd.ExecuteScalar(); // reads the file
+            }
+            catch (SqliteException e)
+            {
+                Native = null;
+                throw new COMException(e.Message, unchecked((int)0x80004005)); // E_FAIL, as Jet gives a file it can't open or read
+            }
         }
 
         public void Close()

@@ -129,6 +129,7 @@ namespace DevExpress.Pdf
 
         public void AddToPageForeground(PdfPage page, float dpiX = 96, float dpiY = 96)
         {
+            if (texts.Count == 0) return; // a page with nothing to add stays as it is
             using (var g = XGraphics.FromPdfPage(page.Inner, XGraphicsPdfPageOptions.Append))
                 foreach (var t in texts)
                     g.DrawString(t.Value, new XFont(t.Family, t.Size, t.Style),
