@@ -37,17 +37,17 @@ namespace ADODB
             }
             if (string.IsNullOrEmpty(file)) throw new ArgumentException("Data Source missing from the connection string.");
             // Jet opens only an existing database file.
-            Native = new SqliteConnection("Data Source=" + file + ";Version=3;FailIfMissing=True;");
+            var native = new SqliteConnection("Data Source=" + file + ";Version=3;FailIfMissing=True;");
             try
             {
-                Native.Open();
-                using (var cmd = new SqliteCommand("SELECT 1 FROM sqlite_master LIMIT 1", Native)) cmd.ExecuteScalar(); // reads the file
+                native.Open();
+                using (var cmd = new SqliteCommand("SELECT 1 FROM sqlite_master LIMIT 1", native)) cmd.ExecuteScalar(); // reads the file
             }
             catch (SqliteException e)
             {
-                Native = null;
                 throw new COMException(e.Message, unchecked((int)0x80004005)); // E_FAIL, as Jet gives a file it can't open or read
             }
+            Native = native;
         }
 
         public void Close()
@@ -81,6 +81,7 @@ namespace ADODB
 
     public class Recordset
     {
+        internal const string NoCurrentRecord = "Either BOF or EOF is True, or the current record has been deleted.";
         Connection conn;
         string table;
         internal List<string> Names = new List<string>();
@@ -141,7 +142,7 @@ namespace ADODB
 
         public void MoveNext()
         {
-            if (EOF) throw new InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.");
+            if (EOF) throw new InvalidOperationException(NoCurrentRecord);
             pos++;
             Load();
         }
@@ -174,7 +175,7 @@ namespace ADODB
                 }
                 else
                 {
-                    if (original == null) throw new InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.");
+                    if (original == null) throw new InvalidOperationException(NoCurrentRecord);
                     if (set.Count == 0) return;
                     var match = Enumerable.Range(0, Names.Count).Select(i =>
                     {
@@ -250,7 +251,7 @@ namespace ADODB
 
         object[] Current
         {
-            get { return rs.Buffer ?? throw new InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted."); }
+            get { return rs.Buffer ?? throw new InvalidOperationException(Recordset.NoCurrentRecord); }
         }
     }
 }
