@@ -301,6 +301,7 @@ errh:
             ' Any error while opening counts as "table missing". The name is not bracketed, unlike
             ' in the other checks.
             RSVF.Open("SELECT TOP 1 * FROM " & NOME & "", Base, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
+            RSVF.Close()
 
         Catch RSVF_Exception As Exception
             TestDelta = False

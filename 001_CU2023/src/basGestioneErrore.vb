@@ -15,7 +15,7 @@ Module basGestioneErrore
             ' program, leaving the close to the caller.
             If Numero = -2147467259 Then
                 'Unable to write data To the transport connection
-                MsgBox("Attenzione il server dati non è più in linea. Il programma verrà chiuso. (" & Dadove & " " & Descrizione & ").", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Errore di rete o disco")
+                If SenzaMessaggio = False Then MsgBox("Attenzione il server dati non è più in linea. Il programma verrà chiuso. (" & Dadove & " " & Descrizione & ").", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Errore di rete o disco")
 
                 strAppoggio = "N"
             Else
@@ -39,7 +39,7 @@ Module basGestioneErrore
 
         Catch
             ' Returns "N" if the service call threw.
-            MsgBox("Errore imprevisto.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Controllo:")
+            If SenzaMessaggio = False Then MsgBox("Errore imprevisto.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Controllo:")
         End Try
         Return strAppoggio
     End Function

@@ -26,7 +26,7 @@ Module basMain
         If Stampa.IniziaStampa(PathModelli, args(1), Base.ConnectionString, args(2), args(3), args(4), If(args.Length > 5, args(5), "")) Then
             Stampa.StampaDefinitivamente()
         Else
-            MsgBox("Stampa non eseguita: manca almeno uno dei modelli PDF in " & PathModelli & ".", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Stampa modello")
+            MsgBox("Stampa non eseguita: manca almeno uno dei modelli PDF in " & PathModelli & ", o un errore l'ha fermata.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Stampa modello")
         End If
         Exit Sub
 errh:

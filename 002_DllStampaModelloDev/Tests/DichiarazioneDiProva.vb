@@ -22,7 +22,7 @@ Public Class DichiarazioneDiProva
         For Each R In {(1, CF1, "VERDI"), (2, CF2, "BIANCHI")}
             Dim P As Integer = R.Item1
             Db.Riga("D", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", P, "CF", R.Item2, "COGNOME", R.Item3, "TIPOINVIO", "2", "DATANASCITA", "1970-02-02")
-            Db.Riga("G1", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", P, "MODULO", 1, "DB001001", 11110 + P, "DB001261", 2610 + P, "DB001411", 4110 + P)
+            Db.Riga("G1", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", P, "MODULO", 1, "DB001001", 11110 + P, "DB001261", 2610 + P, "DB001403", 4030 + P, "DB001411", 4110 + P)
             Db.Riga("G2", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", P, "MODULO", 1, "DB001470", 4700 + P, "DB001531", 5310 + P, "DB001701", 7010 + P,
                     "DC001001", "DC-" & P, "DC001008", "000000000000", "DC001038", "000000000000")
             Db.Riga("G3", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", P, "MODULO", 1, "DF001801", 8010 + P, "DF001894", 8940 + P, "DN001001", "DN-" & P, "DC001062", 6200 + P, "DC001063", 6300 + P,

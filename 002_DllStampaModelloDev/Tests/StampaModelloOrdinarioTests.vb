@@ -26,6 +26,7 @@ Public Class StampaModelloOrdinarioTests
         Next
         Assert.Contains(FormatNumber(6201, 2), Pagine(8))
         Assert.Contains(FormatNumber(6301, 2), Pagine(8))
+        Assert.Contains(FormatNumber(4031, 2), Pagine(4))
         Assert.Contains("BIANCHI", Pagine(14))
         Assert.Contains(FormatNumber(8942, 2), Pagine(22))
         Assert.Contains("DN-2", Pagine(23))
@@ -56,12 +57,34 @@ Public Class StampaModelloOrdinarioTests
     Public Sub UnCampoDOrdinamentoCheNonEInDNonArrivaAllaQuery()
         Dim Dichiarazione As New DichiarazioneDiProva()
         Dim Modello As New clsStampaModelloOrdinario
+        Dim Esito As Boolean = True
         Dim Messaggi As List(Of String) = DatabaseDiProva.RispondiAiMessaggi("No",
-            Sub() Modello.IniziaStampa(DichiarazioneDiProva.Modelli("Ordinario"), "1", Dichiarazione.Connessione, "AZ1", 0, "PROGRESSIVO; DROP TABLE D", ""))
+            Sub() Esito = Modello.IniziaStampa(DichiarazioneDiProva.Modelli("Ordinario"), "1", Dichiarazione.Connessione, "AZ1", 0, "PROGRESSIVO; DROP TABLE D", ""))
 
         Assert.Contains("Campo di ordinamento non presente nella tabella D", Messaggi.Single())
         Assert.Equal(2L, Dichiarazione.Db.Leggi("SELECT COUNT(*) FROM D"))
         Assert.Equal("SI", GetSetting("CU2023", "Run", "ChiudiXErrore", ""))
+        ' The print stopped, so it is not reported as done.
+        Assert.False(Esito)
+    End Sub
+
+    <Fact>
+    Public Sub UnModuloSenzaG2OSenzaG3NonPrendeIDatiDelModuloPrima()
+        Dim Dichiarazione As New DichiarazioneDiProva()
+        ' VERDI's module 2 has G3 but no G2; BIANCHI's module 1 has G2 but no G3.
+        Dichiarazione.Db.Riga("G1", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", 1, "MODULO", 2, "DB001001", 11121)
+        Dichiarazione.Db.Riga("G3", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", 1, "MODULO", 2, "DN001001", "DN-12",
+                              "DC001040", "000000000000", "DC001044", "000000000000", "DC001050", "000000000000")
+        Dichiarazione.Db.Esegui("DELETE FROM G3 WHERE PROGRESSIVO = 2")
+        Dim Pagine As List(Of String) = Nothing
+
+        Dim Messaggi As List(Of String) = DatabaseDiProva.RispondiAiMessaggi("Yes", Sub() Pagine = DichiarazioneDiProva.Pagine(Stampa(Dichiarazione, 0, "PROGRESSIVO", "")))
+
+        Assert.Empty(Messaggi)
+        Assert.Equal(26, Pagine.Count)
+        ' Module 2's G3 page (9) holds none of module 1's G2 slots.
+        Assert.Contains(FormatNumber(11121, 2), Pagine(12))
+        Assert.DoesNotContain("DC-1", Pagine(14))
     End Sub
 
     <Fact>

@@ -28,6 +28,23 @@ Public Class StampaModelloSinteticoTests
     End Sub
 
     <Fact>
+    Public Sub UnPercipienteNonPrendeIDatiDiQuelloPrima()
+        Dim Dichiarazione As New DichiarazioneDiProva()
+        ' BIANCHI: a code of 11 characters after VERDI's 16, and G2 but no G3.
+        Dichiarazione.Db.Esegui("UPDATE D SET CF = '01234567890' WHERE PROGRESSIVO = 2")
+        Dichiarazione.Db.Esegui("DELETE FROM G3 WHERE PROGRESSIVO = 2")
+        Dim Pagine As List(Of String) = Nothing
+
+        Dim Messaggi As List(Of String) = DatabaseDiProva.RispondiAiMessaggi("Yes", Sub() Pagine = Stampa(Dichiarazione, 0, "PROGRESSIVO", ""))
+
+        Assert.Empty(Messaggi)
+        Assert.Equal(16, Pagine.Count)
+        Assert.Contains("DC-2", Pagine(12))
+        Assert.DoesNotContain(FormatNumber(8011, 2), Pagine(12))
+        Assert.Equal("01234567890", Pagine(15).Replace(" ", "").Trim())
+    End Sub
+
+    <Fact>
     Public Sub UnaRigaLSenzaLB001001NonFaPagina()
         Dim Dichiarazione As New DichiarazioneDiProva()
         Dichiarazione.Db.Riga("L", "ID", 1, "CodiceAz", "AZ1", "PROGRESSIVO", 2, "MODULO", 1, "LB001002", 1002)

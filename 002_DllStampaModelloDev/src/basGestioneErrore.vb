@@ -2,14 +2,15 @@ Module basGestioneErrore
     ''' <summary>
     ''' Returns "Y" or "N" according to the user's choice. "N" is also stored in the registry as
     ''' Run/ChiudiXErrore = SI, except for the server-offline code, which only shows a message. If
-    ''' reporting itself fails, "N" is returned and nothing is stored.
+    ''' reporting itself fails, "N" is returned and nothing is stored. SenzaMessaggio leaves out
+    ''' those two messages; the report still asks.
     ''' </summary>
     Public Function GestioneERRORE(ByVal Numero As Integer, ByVal Descrizione As String, ByVal Dadove As String, Optional ByVal SenzaMessaggio As Boolean = False) As String
         Dim StrLog As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\ZallaFen\CU2023\"
         Dim Risposta As String = "N"
         Try
             If Numero = -2147467259 Then
-                MsgBox("Attenzione il server dati non è più in linea. Il programma verrà chiuso. (" & Dadove & " " & Descrizione & ").", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Errore di rete o disco")
+                If SenzaMessaggio = False Then MsgBox("Attenzione il server dati non è più in linea. Il programma verrà chiuso. (" & Dadove & " " & Descrizione & ").", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Errore di rete o disco")
                 Risposta = "N"
             Else
 
@@ -30,7 +31,7 @@ Module basGestioneErrore
             End If
 
         Catch ex As System.Exception
-            MsgBox("Errore imprevisto.", MsgBoxStyle.Critical, "Controllo:")
+            If SenzaMessaggio = False Then MsgBox("Errore imprevisto.", MsgBoxStyle.Critical, "Controllo:")
         End Try
         GestioneERRORE = Risposta
     End Function

@@ -191,6 +191,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' before SalvaFile receives the processor.
         graph.AddToPageForeground(currentPage)
         SalvaFile(processor)
+        graph.Dispose()
+        _Font.Dispose()
+        processor.Dispose()
 
 
     End Sub
@@ -424,6 +427,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' save.
         graph.AddToPageForeground(currentPage)
         SalvaFile(processor)
+        graph.Dispose()
+        _Font.Dispose()
+        processor.Dispose()
 
 
     End Sub

@@ -398,6 +398,9 @@ Partial Public Class clsStampaModelloOrdinario
         pdfGraphics.AddToPageForeground(pdfPage)
 
         SalvaFile(pdfViewer)
+        pdfGraphics.Dispose()
+        myFont.Dispose()
+        pdfViewer.Dispose()
 
     End Sub
 

@@ -92,7 +92,7 @@ Partial Public Class clsStampaModelloOrdinario
 
         ' Zero amounts print as blank boxes. Only an entry equal to exactly "0" is emptied; values
         ' such as "0,00" or " 0" are drawn as they are.
-        For i = 1 To 419
+        For i = 1 To 421
             Select Case i
                 'modificato 13.11.2015 1.6.9
                 Case 2, 3, 21, 102, 103, 121, 202, 203, 221, 302, 303, 321, 402, 403, 421
@@ -620,6 +620,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' therefore follow the last DrawString and come before SalvaFile.
         graphics.AddToPageForeground(pageCropBox)
         SalvaFile(processor)
+        graphics.Dispose()
+        drawFormat.Dispose()
+        processor.Dispose()
 
     End Sub
 End Class

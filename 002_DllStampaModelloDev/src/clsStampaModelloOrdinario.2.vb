@@ -183,6 +183,9 @@ Partial Public Class clsStampaModelloOrdinario
                     CreaFoglio14(ElaboraCampiL, "1", "1", "XXX")
 
                     ' Test mode ends here without running a single query.
+                    Base.Close()
+                    Base = Nothing
+                    Cursor.Current = Cursors.Default
                     Return res
                 End If
             End If
@@ -360,8 +363,8 @@ Partial Public Class clsStampaModelloOrdinario
             rsLocale.Close()
             rsLocale = Nothing
 
-            ' Cleared once before the recipient loop. Each recipient's code then overwrites the
-            ' positions it covers.
+            ' Cleared before the recipient loop and again for each recipient, so a shorter code
+            ' leaves no characters of the one before.
             For I As Integer = 1 To 16
                 CFSPEZZATO(I) = ""
             Next
@@ -380,6 +383,7 @@ Partial Public Class clsStampaModelloOrdinario
             ' variables can be reopened for the next recipient.
             Do While rsLocale.EOF = False
                 SvuotaCampi(ElaboraCampiD, 0, ElaboraCampiD.Length)
+                SvuotaCampi(CFSPEZZATO, 1, 16)
 
                 ElaboraCampiD(0) = "2022"
                 ElaboraCampiD(1) = CFAZINTERO
@@ -675,10 +679,16 @@ Partial Public Class clsStampaModelloOrdinario
                     rsLocale2.Close()
                     rsLocale2 = Nothing
 
-                    ' Both arrays are cleared before the G2 query, so a module with no G2 row
-                    ' starts the next one clean.
+                    ' These arrays are cleared before the G2 query, so a module with no G2 row
+                    ' starts clean and prints nothing of the module before.
                     SvuotaCampi(ElaboraCampiG2_2, 0, ElaboraCampiG2_2.Length)
                     SvuotaCampi(ElaboraCampiQ2, 0, ElaboraCampiQ2.Length)
+                    SvuotaCampi(ElaboraCampiG3, 0, ElaboraCampiG3.Length)
+                    SvuotaCampi(R_Barrato, 0, R_Barrato.Length)
+                    SvuotaCampi(F_Barrato, 0, F_Barrato.Length)
+                    SvuotaCampi(V_Barrato, 0, V_Barrato.Length)
+                    SvuotaCampi(L_Barrato, 0, L_Barrato.Length)
+                    SvuotaCampi(H_Barrato, 0, H_Barrato.Length)
                     'ELABORAZIONE DI G2  **********************************************
                     rsLocale2 = New ADODB.Recordset
                     rsLocale2.Open("SELECT * FROM G2 WHERE ID=" & Val(Idc) & " AND CodiceAz='" & Replace(CodiceAzienda, "'", "''") & "' AND PROGRESSIVO=" & rsLocale.Fields("PROGRESSIVO").Value & " AND MODULO=" & rsLocale1.Fields("MODULO").Value & "", Base, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
@@ -752,10 +762,11 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(10) = rsLocale2.Fields("DB602008").Value
                         End If
 
-                        ' The G3 pairs fill slots 68..83 two per row: DB602 goes to 68 and 69,
-                        ' DB603 to 70 and 71, and so on up to DB609 at 82 and 83.
-                        ElaboraCampiQ2(68) = rsLocale3.Fields("DB602009").Value
-                        ElaboraCampiQ2(69) = rsLocale3.Fields("DB602010").Value
+                        ' The G3 pairs, when the module has a G3 row, fill slots 68..83 two per
+                        ' row: DB602 goes to 68 and 69, DB603 to 70 and 71, and so on up to DB609
+                        ' at 82 and 83.
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(68) = rsLocale3.Fields("DB602009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(69) = rsLocale3.Fields("DB602010").Value
 
                         ' Rows DB603..DB609 each use eight consecutive slots. The first three are
                         ' the F, A and D boxes, ticked one at most; any other code ticks none.
@@ -785,8 +796,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(18) = rsLocale2.Fields("DB603008").Value
                         End If
 
-                        ElaboraCampiQ2(70) = rsLocale3.Fields("DB603009").Value
-                        ElaboraCampiQ2(71) = rsLocale3.Fields("DB603010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(70) = rsLocale3.Fields("DB603009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(71) = rsLocale3.Fields("DB603010").Value
 
                         Select Case rsLocale2.Fields("DB604001").Value
                             Case "F"
@@ -812,8 +823,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(26) = rsLocale2.Fields("DB604008").Value
                         End If
 
-                        ElaboraCampiQ2(72) = rsLocale3.Fields("DB604009").Value
-                        ElaboraCampiQ2(73) = rsLocale3.Fields("DB604010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(72) = rsLocale3.Fields("DB604009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(73) = rsLocale3.Fields("DB604010").Value
 
                         Select Case rsLocale2.Fields("DB605001").Value
                             Case "F"
@@ -839,8 +850,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(34) = rsLocale2.Fields("DB605008").Value
                         End If
 
-                        ElaboraCampiQ2(74) = rsLocale3.Fields("DB605009").Value
-                        ElaboraCampiQ2(75) = rsLocale3.Fields("DB605010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(74) = rsLocale3.Fields("DB605009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(75) = rsLocale3.Fields("DB605010").Value
 
                         Select Case rsLocale2.Fields("DB606001").Value
                             Case "F"
@@ -865,8 +876,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(42) = rsLocale2.Fields("DB606008").Value
                         End If
 
-                        ElaboraCampiQ2(76) = rsLocale3.Fields("DB606009").Value
-                        ElaboraCampiQ2(77) = rsLocale3.Fields("DB606010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(76) = rsLocale3.Fields("DB606009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(77) = rsLocale3.Fields("DB606010").Value
 
                         Select Case rsLocale2.Fields("DB607001").Value
                             Case "F"
@@ -891,8 +902,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(50) = rsLocale2.Fields("DB607008").Value
                         End If
 
-                        ElaboraCampiQ2(78) = rsLocale3.Fields("DB607009").Value
-                        ElaboraCampiQ2(79) = rsLocale3.Fields("DB607010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(78) = rsLocale3.Fields("DB607009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(79) = rsLocale3.Fields("DB607010").Value
 
                         Select Case rsLocale2.Fields("DB608001").Value
                             Case "F"
@@ -917,8 +928,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(58) = rsLocale2.Fields("DB608008").Value
                         End If
 
-                        ElaboraCampiQ2(80) = rsLocale3.Fields("DB608009").Value
-                        ElaboraCampiQ2(81) = rsLocale3.Fields("DB608010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(80) = rsLocale3.Fields("DB608009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(81) = rsLocale3.Fields("DB608010").Value
 
                         Select Case rsLocale2.Fields("DB609001").Value
                             Case "F"
@@ -943,8 +954,8 @@ Partial Public Class clsStampaModelloOrdinario
                             ElaboraCampiQ2(66) = rsLocale2.Fields("DB609008").Value
                         End If
 
-                        ElaboraCampiQ2(82) = rsLocale3.Fields("DB609009").Value
-                        ElaboraCampiQ2(83) = rsLocale3.Fields("DB609010").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(82) = rsLocale3.Fields("DB609009").Value
+                        If rsLocale3.EOF = False Then ElaboraCampiQ2(83) = rsLocale3.Fields("DB609010").Value
                         ' Slot 67 holds the single DB610 value that follows the repeated rows.
                         ElaboraCampiQ2(67) = rsLocale2.Fields("DB610001").Value
 
@@ -978,12 +989,6 @@ Partial Public Class clsStampaModelloOrdinario
                         CreaFoglio8(ElaboraCampiG2_3, rsLocale1.Fields("PROGRESSIVO").Value, rsLocale1.Fields("MODULO").Value, rsLocale.Fields("CF").Value)
 
                         'ELABORAZIONE DI G3  **********************************************
-                        SvuotaCampi(ElaboraCampiG3, 0, ElaboraCampiG3.Length)
-                        SvuotaCampi(R_Barrato, 0, R_Barrato.Length)
-                        SvuotaCampi(F_Barrato, 0, F_Barrato.Length)
-                        SvuotaCampi(V_Barrato, 0, V_Barrato.Length)
-                        SvuotaCampi(L_Barrato, 0, L_Barrato.Length)
-                        SvuotaCampi(H_Barrato, 0, H_Barrato.Length)
 
                         ' Slots 1..39 of the G3 page come from the G2 row. Slots 40 and up come
                         ' from the G3 row further below.
@@ -997,9 +1002,9 @@ Partial Public Class clsStampaModelloOrdinario
                             End If
                         Next
 
-                        rsLocale3.Close()
-                        rsLocale3 = Nothing
                     End If
+                    rsLocale3.Close()
+                    rsLocale3 = Nothing
                     rsLocale2.Close()
                     rsLocale2 = Nothing
 
@@ -1020,12 +1025,13 @@ Partial Public Class clsStampaModelloOrdinario
                         'anteprima DC001008
                         ElaboraCampiG3(8) = Trim(ElaboraCampiG3(8))
                         ' Trimmed first so leading spaces do not shift positions. Each character
-                        ' maps to one box: "0" leaves it blank and any other character ticks it,
+                        ' maps to one box: "0", or no character past the end of a short value,
+                        ' leaves it blank and any other character ticks it,
                         ' e.g. "100000000001" ticks boxes 1 and 12. Slots 8 and 38 were read from
                         ' the G2 row; 40, 44 and 50 from this G3 row.
                         For ic As Integer = 1 To 12
                             R_Barrato(ic) = Mid(ElaboraCampiG3(8), ic, 1)
-                            If R_Barrato(ic) = "0" Then
+                            If R_Barrato(ic) = "0" Or R_Barrato(ic) = "" Then
                                 R_Barrato(ic) = ""
                             Else
                                 R_Barrato(ic) = "X"
@@ -1036,7 +1042,7 @@ Partial Public Class clsStampaModelloOrdinario
                         ElaboraCampiG3(38) = Trim(ElaboraCampiG3(38))
                         For ic As Integer = 1 To 12
                             F_Barrato(ic) = Mid(ElaboraCampiG3(38), ic, 1)
-                            If F_Barrato(ic) = "0" Then
+                            If F_Barrato(ic) = "0" Or F_Barrato(ic) = "" Then
                                 F_Barrato(ic) = ""
                             Else
                                 F_Barrato(ic) = "X"
@@ -1046,7 +1052,7 @@ Partial Public Class clsStampaModelloOrdinario
                         ElaboraCampiG3(40) = Trim(ElaboraCampiG3(40))
                         For ic As Integer = 1 To 12
                             V_Barrato(ic) = Mid(ElaboraCampiG3(40), ic, 1)
-                            If V_Barrato(ic) = "0" Then
+                            If V_Barrato(ic) = "0" Or V_Barrato(ic) = "" Then
                                 V_Barrato(ic) = ""
                             Else
                                 V_Barrato(ic) = "X"
@@ -1056,7 +1062,7 @@ Partial Public Class clsStampaModelloOrdinario
                         ElaboraCampiG3(44) = Trim(ElaboraCampiG3(44))
                         For ic As Integer = 1 To 12
                             L_Barrato(ic) = Mid(ElaboraCampiG3(44), ic, 1)
-                            If L_Barrato(ic) = "0" Then
+                            If L_Barrato(ic) = "0" Or L_Barrato(ic) = "" Then
                                 L_Barrato(ic) = ""
                             Else
                                 L_Barrato(ic) = "X"
@@ -1066,7 +1072,7 @@ Partial Public Class clsStampaModelloOrdinario
                         ElaboraCampiG3(50) = Trim(ElaboraCampiG3(50))
                         For ic As Integer = 1 To 12
                             H_Barrato(ic) = Mid(ElaboraCampiG3(50), ic, 1)
-                            If H_Barrato(ic) = "0" Then
+                            If H_Barrato(ic) = "0" Or H_Barrato(ic) = "" Then
                                 H_Barrato(ic) = ""
                             Else
                                 H_Barrato(ic) = "X"
@@ -1161,7 +1167,7 @@ Partial Public Class clsStampaModelloOrdinario
                         CreaFoglio11(ElaboraCampiG3_2, rsLocale1.Fields("PROGRESSIVO").Value, rsLocale1.Fields("MODULO").Value, rsLocale.Fields("CF").Value)
 
                         'ELABORAZIONE DI H  **********************************************
-                        SvuotaCampi(ElaboraCampiH, 1, ElaboraCampiFrontespizio.Length)
+                        SvuotaCampi(ElaboraCampiH, 1, ElaboraCampiH.Length)
                         ' Fields DN001001..DN001054 of the G3 row fill slots 1..54 in order.
                         I = 1
                         ElaboraCampiH(I) = rsLocale2.Fields("DN001001").Value : I += 1
@@ -1377,11 +1383,12 @@ Partial Public Class clsStampaModelloOrdinario
         Cursor.Current = Cursors.Default
         Return res
 errori:
-        ' When the answer is "N", processing stops and res is returned with whatever value it had
-        ' when the error occurred.
+        ' When the answer is "N", processing stops and False is returned, so the caller does not
+        ' treat the incomplete print as done.
         If GestioneERRORE(Err.Number, Err.Description, "DLLStampaModello - Compare", False) <> "N" Then
             Resume Next
         End If
+        res = False
         Cursor.Current = Cursors.Default
         Return res
     End Function

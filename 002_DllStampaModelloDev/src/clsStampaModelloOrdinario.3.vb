@@ -78,14 +78,14 @@ Partial Public Class clsStampaModelloOrdinario
         ' With StampaSingola set, no message is shown and the cursor is not reset here. The
         ' caller is left to handle both.
         If StampaSingola = False Then
-            MsgBox("Il file PDF è stato salvato nella cartella " + NomeFile + ".", vbInformation, "Creazione file ultimata")
+            If IO.File.Exists(NomeFile) Then MsgBox("Il file PDF è stato salvato nella cartella " + NomeFile + ".", vbInformation, "Creazione file ultimata")
             Cursor.Current = Cursors.Default
         End If
         Exit Sub
 Errori:
         ' Unless GestioneERRORE returns "N", execution resumes at the statement after the one
-        ' that failed. A failed save can then still close the document and the progress form
-        ' and show the confirmation message.
+        ' that failed. A failed save can then still close the document and the progress form,
+        ' but the confirmation message shows only when the file is there.
         If GestioneERRORE(Err.Number, Err.Description, "DLLStampaModello - StampaDefinitivamente", False) <> "N" Then Resume Next
 
         Cursor.Current = Cursors.Default
@@ -96,8 +96,8 @@ Errori:
         t = ""
         Try
             ' The temporary name is the current date and time, converted to a string with its
-            ' separators and spaces stripped, plus "PDF00.pdf". It only changes once per
-            ' second, so two pages saved within the same second get the same name.
+            ' separators and spaces stripped, plus "PDF", the page's number and ".pdf". The
+            ' number keeps apart the pages saved within the same second.
             t = Now
             t = Replace(t, "/", "")
             t = Replace(t, "\", "")
@@ -105,7 +105,8 @@ Errori:
             t = Replace(t, ".", "")
             t = Replace(t, ".", "")
             t = Replace(t, " ", "")
-            t = Trim(t) + "PDF00.pdf"
+            Pagine = Pagine + 1
+            t = Trim(t) + "PDF" + Format(Pagine, "00") + ".pdf"
             t = StrTmp + "\" + t
 
             ' This deletes a leftover file with the same name before saving. If the delete
@@ -180,6 +181,7 @@ Errori:
         ' With an empty Dato(4), no page is produced and nothing is appended to the final
         ' document.
         If Len(Dato(4)) = 0 Then
+            pdfDocumentProcessor1.Dispose()
             Exit Sub
         End If
 
@@ -356,6 +358,9 @@ Errori:
         gr.AddToPageForeground(lastPage)
 
         SalvaFile(pdfDocumentProcessor1)
+        gr.Dispose()
+        fontDataString.Dispose()
+        pdfDocumentProcessor1.Dispose()
 
     End Sub
 
@@ -455,6 +460,9 @@ Errori:
         gr.AddToPageForeground(lastPage)
 
         SalvaFile(pdfDocumentProcessor1)
+        gr.Dispose()
+        fontDataString.Dispose()
+        pdfDocumentProcessor1.Dispose()
 
     End Sub
 
@@ -709,6 +717,9 @@ Errori:
         gr.AddToPageForeground(lastPage)
 
         SalvaFile(pdfDocumentProcessor1)
+        gr.Dispose()
+        fontDataString.Dispose()
+        pdfDocumentProcessor1.Dispose()
     End Sub
 
 End Class

@@ -530,6 +530,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' Saving happens after the text is added to the page, otherwise the file would hold the
         ' bare template.
         SalvaFile(documentProcessor)
+        graphics.Dispose()
+        Carattere.Dispose()
+        documentProcessor.Dispose()
     End Sub
 
 
@@ -717,6 +720,7 @@ Partial Public Class clsStampaModelloOrdinario
         Dato(407) = BasCostanti.FormattaADestra(Dato(407), 11, 2)
         Dato(408) = BasCostanti.FormattaADestra(Dato(408), 11, 2)
         Dato(409) = BasCostanti.FormattaADestra(Dato(409), 11, 2)
+        Dato(403) = BasCostanti.FormattaADestra(Dato(403), 11, 2)
 
 
         ' The y value differs by a point or two between boxes on the same row (75 vs 77). These
@@ -1055,7 +1059,7 @@ Partial Public Class clsStampaModelloOrdinario
 
         pf = New PointF(399, 676)
         p = BasCostanti.ConvertCoordinates(pf, page, 96, 96)
-        ' This box shows 403.
+        ' This box shows 403, padded like 394 above it.
         graphics.DrawString(Dato(403), Carattere, solidBrush, p)
 
 
@@ -1066,6 +1070,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' Saving happens after the text is added to the page, otherwise the file would hold the
         ' bare template.
         SalvaFile(documentProcessor)
+        graphics.Dispose()
+        Carattere.Dispose()
+        documentProcessor.Dispose()
     End Sub
 
 

@@ -492,5 +492,8 @@ Partial Public Class clsStampaModelloOrdinario
         ' the text.
         gr.AddToPageForeground(page)
         SalvaFile(pdfprocessor)
+        gr.Dispose()
+        myFont.Dispose()
+        pdfprocessor.Dispose()
     End Sub
 End Class

@@ -841,6 +841,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' This runs only after the drawn text has been added to the page foreground. Without that
         ' step the DrawString calls would leave the page unchanged.
         SalvaFile(objPDFDocProc)
+        objGraphics.Dispose()
+        font7.Dispose()
+        objPDFDocProc.Dispose()
 
     End Sub
 

@@ -221,6 +221,9 @@ Partial Public Class clsStampaModelloOrdinario
         gr.AddToPageForeground(p1)
 
         SalvaFile(mdr)
+        gr.Dispose()
+        f.Dispose()
+        mdr.Dispose()
 
     End Sub
 

@@ -526,6 +526,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' here, so any new field must be drawn before this line.
         graphics.AddToPageForeground(page)
         SalvaFile(Pdp)
+        graphics.Dispose()
+        font.Dispose()
+        Pdp.Dispose()
     End Sub
 
 

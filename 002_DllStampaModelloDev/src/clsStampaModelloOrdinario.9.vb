@@ -624,6 +624,9 @@ Partial Public Class clsStampaModelloOrdinario
         ' SalvaFile receives the processor after the page content has been added, so the saved
         ' file contains all the fields drawn above.
         SalvaFile(Stampa)
+        BigliaH.Dispose()
+        font1.Dispose()
+        Stampa.Dispose()
 
     End Sub
 

@@ -277,9 +277,12 @@ Partial Public Class clsStampaModelloSintetico
             ' Nothing drawn above becomes part of the page until this call. It must come after the
             ' last DrawString and before saving.
             graphics.AddToPageForeground(lastPage)
+            font.Dispose()
 
         End With
         SalvaFile(processor)
+        graphics.Dispose()
+        processor.Dispose()
     End Sub
 
 

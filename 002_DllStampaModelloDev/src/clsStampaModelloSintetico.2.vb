@@ -7,8 +7,8 @@ Partial Public Class clsStampaModelloSintetico
 
     ''' <summary>
     ''' Per recipient the page order is: page 1, then for each G1 module pages 2 to 6, then the H
-    ''' pages (7, or 9 and 10 when there are none), then one page 8 per L module. Returns False only
-    ''' when the templates are missing.
+    ''' pages (7, or 9 and 10 when there are none), then one page 8 per L module. Returns False
+    ''' when the templates are missing or an error stops the print.
     ''' </summary>
     Public Function IniziaStampa(ByVal Path As String, ByVal Idc As String, ByVal iStringaConnessioneDB As String, ByVal CodiceAzienda As String, ByVal Progressivo As Long, ByVal CampoDOrdinamento As String, ByVal CampoOrdinamentoDaStampare As String) As Boolean
 
@@ -182,6 +182,9 @@ Partial Public Class clsStampaModelloSintetico
 
 
                 'FINE TEST
+                Base.Close()
+                Base = Nothing
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 Exit Function
 
             End If
@@ -304,8 +307,9 @@ Partial Public Class clsStampaModelloSintetico
         While Not rec.EOF
 
             ' Slots 0 to 37 are cleared for each recipient. Slots 38 to 41 are assigned explicitly
-            ' below.
+            ' below. The split code is cleared too, so a shorter code keeps nothing of the last one.
             SvuotaCampi(myF1, 0, 37)
+            SvuotaCampi(CFSPEZZATO, 1, 16)
 
             ' The year in field 0 is a fixed literal.
             myF1(0) = "2022"
@@ -407,7 +411,8 @@ Partial Public Class clsStampaModelloSintetico
                 ' With 403 slots this clears indexes 0 to 393. Slots 394 to 402 are not cleared
                 ' here.
                 SvuotaCampi(myF2, 0, myF2.Length - 10)
-                SvuotaCampi(mydb001, 0, 77)
+                SvuotaCampi(mydb001, 0, 83)
+                SvuotaCampi(myF5, 0, myF5.Length)
 
                 SvuotaCampi(F5R008, 0, 12)
                 SvuotaCampi(F5R038, 0, 12)
@@ -632,10 +637,11 @@ Partial Public Class clsStampaModelloSintetico
                         mydb001(10) = recD.Fields("DB602008").Value
                     End If
 
-                    ' The G3 pairs for the eight positions go to slots 66+2n and 67+2n. For
-                    ' example, position 1 uses 68 and 69, and position 8 uses 82 and 83.
-                    mydb001(68) = recF3.Fields("DB602009").Value
-                    mydb001(69) = recF3.Fields("DB602010").Value
+                    ' The G3 pairs for the eight positions go to slots 66+2n and 67+2n, when the
+                    ' module has a G3 row. For example, position 1 uses 68 and 69, and position 8
+                    ' uses 82 and 83.
+                    If recF3.EOF = False Then mydb001(68) = recF3.Fields("DB602009").Value
+                    If recF3.EOF = False Then mydb001(69) = recF3.Fields("DB602010").Value
 
                     'posizione 2 quadro d
                     Select Case recD.Fields("DB603001").Value
@@ -660,8 +666,8 @@ Partial Public Class clsStampaModelloSintetico
                         mydb001(18) = recD.Fields("DB603008").Value
                     End If
 
-                    mydb001(70) = recF3.Fields("DB603009").Value
-                    mydb001(71) = recF3.Fields("DB603010").Value
+                    If recF3.EOF = False Then mydb001(70) = recF3.Fields("DB603009").Value
+                    If recF3.EOF = False Then mydb001(71) = recF3.Fields("DB603010").Value
                     'posizione 3 quadro d
                     Select Case recD.Fields("DB604001").Value
                         Case "F"
@@ -688,8 +694,8 @@ Partial Public Class clsStampaModelloSintetico
                         mydb001(26) = recD.Fields("DB604008").Value
                     End If
 
-                    mydb001(72) = recF3.Fields("DB604009").Value
-                    mydb001(73) = recF3.Fields("DB604010").Value
+                    If recF3.EOF = False Then mydb001(72) = recF3.Fields("DB604009").Value
+                    If recF3.EOF = False Then mydb001(73) = recF3.Fields("DB604010").Value
                     'posizione 4 quadro d
                     Select Case recD.Fields("DB605001").Value
                         Case "F"
@@ -717,8 +723,8 @@ Partial Public Class clsStampaModelloSintetico
                     End If
 
 
-                    mydb001(74) = recF3.Fields("DB605009").Value
-                    mydb001(75) = recF3.Fields("DB605010").Value
+                    If recF3.EOF = False Then mydb001(74) = recF3.Fields("DB605009").Value
+                    If recF3.EOF = False Then mydb001(75) = recF3.Fields("DB605010").Value
                     'posizione 5 quadro d
                     Select Case recD.Fields("DB606001").Value
                         Case "F"
@@ -745,8 +751,8 @@ Partial Public Class clsStampaModelloSintetico
                     End If
 
 
-                    mydb001(76) = recF3.Fields("DB606009").Value
-                    mydb001(77) = recF3.Fields("DB606010").Value
+                    If recF3.EOF = False Then mydb001(76) = recF3.Fields("DB606009").Value
+                    If recF3.EOF = False Then mydb001(77) = recF3.Fields("DB606010").Value
                     'posizione 6 quadro d
                     Select Case recD.Fields("DB607001").Value
                         Case "F"
@@ -771,8 +777,8 @@ Partial Public Class clsStampaModelloSintetico
                     If recD.Fields("DB607008").Value = True Then
                         mydb001(50) = recD.Fields("DB607008").Value
                     End If
-                    mydb001(78) = recF3.Fields("DB607009").Value
-                    mydb001(79) = recF3.Fields("DB607010").Value
+                    If recF3.EOF = False Then mydb001(78) = recF3.Fields("DB607009").Value
+                    If recF3.EOF = False Then mydb001(79) = recF3.Fields("DB607010").Value
                     'posizione 7 quadro d
                     Select Case recD.Fields("DB608001").Value
                         Case "F"
@@ -797,8 +803,8 @@ Partial Public Class clsStampaModelloSintetico
                     If recD.Fields("DB608008").Value = True Then
                         mydb001(58) = recD.Fields("DB608008").Value
                     End If
-                    mydb001(80) = recF3.Fields("DB608009").Value
-                    mydb001(81) = recF3.Fields("DB608010").Value
+                    If recF3.EOF = False Then mydb001(80) = recF3.Fields("DB608009").Value
+                    If recF3.EOF = False Then mydb001(81) = recF3.Fields("DB608010").Value
                     'posizione 8 quadro d
                     Select Case recD.Fields("DB609001").Value
                         Case "F"
@@ -823,8 +829,8 @@ Partial Public Class clsStampaModelloSintetico
                         mydb001(66) = recD.Fields("DB609008").Value
                     End If
 
-                    mydb001(82) = recF3.Fields("DB609009").Value
-                    mydb001(83) = recF3.Fields("DB609010").Value
+                    If recF3.EOF = False Then mydb001(82) = recF3.Fields("DB609009").Value
+                    If recF3.EOF = False Then mydb001(83) = recF3.Fields("DB609010").Value
                     ' Slot 67 holds a single value that is not tied to any of the eight positions.
                     mydb001(67) = recD.Fields("DB610001").Value
 
@@ -853,6 +859,7 @@ Partial Public Class clsStampaModelloSintetico
 
                     ' G3 is read again here for the page 5 fields. They are copied only when the
                     ' row exists.
+                    recF3.Close()
                     recF3 = New ADODB.Recordset
                     recF3.Open("SELECT * FROM G3 " & "WHERE ID=" & Idc & " And CodiceAz='" & CodiceAzienda & "' AND PROGRESSIVO=" & rec.Fields("PROGRESSIVO").Value & " AND MODULO=" & recF2.Fields("MODULO").Value & "", Base, 1, 1)
 
@@ -883,14 +890,14 @@ Partial Public Class clsStampaModelloSintetico
 
                     ' Each of the 12 characters becomes a check box: "0" gives blank, and anything
                     ' else gives "X". For example, "100000000001" ticks positions 1 and 12. A
-                    ' value shorter than 12 characters ticks the missing positions, because Mid
+                    ' value shorter than 12 characters leaves the missing positions blank, where Mid
                     ' returns an empty string past the end.
                     myF5(8) = Trim(myF5(8))
 
                     For I = 1 To 12
                         F5R008(I) = Mid(myF5(8), I, 1)
 
-                        If F5R008(I) = "0" Then
+                        If F5R008(I) = "0" Or F5R008(I) = "" Then
                             F5R008(I) = ""
                         Else
                             F5R008(I) = "X"
@@ -902,7 +909,7 @@ Partial Public Class clsStampaModelloSintetico
                     For I = 1 To 12
                         F5R038(I) = Mid(myF5(38), I, 1)
 
-                        If F5R038(I) = "0" Then
+                        If F5R038(I) = "0" Or F5R038(I) = "" Then
                             F5R038(I) = ""
                         Else
                             F5R038(I) = "X"
@@ -914,7 +921,7 @@ Partial Public Class clsStampaModelloSintetico
                     For I = 1 To 12
                         F5R040(I) = Mid(myF5(40), I, 1)
 
-                        If F5R040(I) = "0" Then
+                        If F5R040(I) = "0" Or F5R040(I) = "" Then
                             F5R040(I) = ""
                         Else
                             F5R040(I) = "X"
@@ -926,7 +933,7 @@ Partial Public Class clsStampaModelloSintetico
                     For I = 1 To 12
                         F5R044(I) = Mid(myF5(44), I, 1)
 
-                        If F5R044(I) = "0" Then
+                        If F5R044(I) = "0" Or F5R044(I) = "" Then
                             F5R044(I) = ""
                         Else
                             F5R044(I) = "X"
@@ -938,7 +945,7 @@ Partial Public Class clsStampaModelloSintetico
                     For I = 1 To 12
                         F5R050(I) = Mid(myF5(50), I, 1)
 
-                        If F5R050(I) = "0" Then
+                        If F5R050(I) = "0" Or F5R050(I) = "" Then
                             F5R050(I) = ""
                         Else
                             F5R050(I) = "X"
@@ -947,6 +954,8 @@ Partial Public Class clsStampaModelloSintetico
 
                     Call CreaFoglio5(myF5, recF2.Fields("PROGRESSIVO").Value, recF2.Fields("MODULO").Value, rec.Fields("CF").Value, F5R008, F5R038, F5R040, F5R044, F5R050)
 
+                Else
+                    recF3.Close()
                 End If
                 recD.Close()
                 recD = Nothing
@@ -1223,10 +1232,11 @@ Partial Public Class clsStampaModelloSintetico
         Exit Function
 ErrStampa:
         ' Unless GestioneERRORE answers "N", execution resumes after the failing statement. On "N"
-        ' the cursor is reset and the function returns whatever IniziaStampa held at that moment.
+        ' the cursor is reset and the function returns False.
         If GestioneERRORE(Err.Number, Err.Description, "DLLStampaModello - InizioStampa", False) <> "N" Then
             Resume Next
         End If
+        IniziaStampa = False
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
     End Function

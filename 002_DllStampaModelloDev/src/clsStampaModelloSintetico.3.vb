@@ -60,7 +60,8 @@ Partial Public Class clsStampaModelloSintetico
 
         If StampaSingola = False Then
 
-            MsgBox("Il file PDF è stato salvato nella cartella " & NomeFile & ".", MsgBoxStyle.Information, "Creazione file ultimata")
+            ' A save that failed and was resumed past leaves no file, and no message.
+            If System.IO.File.Exists(NomeFile) Then MsgBox("Il file PDF è stato salvato nella cartella " & NomeFile & ".", MsgBoxStyle.Information, "Creazione file ultimata")
             Cursor.Current = Cursors.Default
 
         Else
@@ -88,8 +89,8 @@ ProxS:
         Try
 
             ' The current date and time, formatted by the current culture, is reduced to its
-            ' digits. The name therefore changes only once per second, and two pages saved within
-            ' the same second share it, which is why any existing file is deleted first.
+            ' digits, and the page's number follows "PDF", so two pages saved within the same
+            ' second get names of their own. A leftover file of an earlier run is deleted first.
             FILENAME = Now
             FILENAME = Replace(FILENAME, "/", "")
             FILENAME = Replace(FILENAME, "\", "")
@@ -98,7 +99,8 @@ ProxS:
             FILENAME = Replace(FILENAME, ".", "")
             FILENAME = Replace(FILENAME, " ", "")
 
-            FILENAME = Trim(FILENAME) & "PDF" & "00" & ".pdf"
+            Pagine = Pagine + 1
+            FILENAME = Trim(FILENAME) & "PDF" & Format(Pagine, "00") & ".pdf"
             FILENAME = StrTmp & "\" & FILENAME
             If System.IO.File.Exists(FILENAME) Then
                 Try
@@ -343,6 +345,9 @@ ProxS:
 
         ' SalvaFile closes pdfDocumentPrincipale and appends the page to the main PDF.
         SalvaFile(pdfDocumentPrincipale)
+        gr.Dispose()
+        fontModello.Dispose()
+        pdfDocumentPrincipale.Dispose()
 
 
     End Sub

@@ -584,6 +584,9 @@ Partial Public Class clsStampaModelloSintetico
         ' must come before it, and it must come before saving.
         graphics.AddToPageForeground(pg)
         SalvaFile(documentProcessor)
+        graphics.Dispose()
+        stringFont.Dispose()
+        documentProcessor.Dispose()
 
     End Sub
 

@@ -603,6 +603,9 @@ Partial Public Class clsStampaModelloSintetico
         ' Saving gets the processor only after the foreground has been added, so the filled values
         ' are part of what is saved.
         SalvaFile(documentProcessor)
+        graphics.Dispose()
+        font.Dispose()
+        documentProcessor.Dispose()
 
     End Sub
 

@@ -475,6 +475,9 @@ Partial Public Class clsStampaModelloSintetico
         ' SalvaFile runs only after the graphics have been added to the page foreground. Saving
         ' before that call would write the template without any of the drawn text.
         SalvaFile(MyPdfDocument)
+        MyGraphicsFile6.Dispose()
+        MyFont.Dispose()
+        MyPdfDocument.Dispose()
 
         ' Keeps the normal path from falling into the error handler below.
         Exit Sub

@@ -622,8 +622,11 @@ Partial Public Class clsStampaModelloSintetico
             Graphics.AddToPageForeground(page)
             'Salva il file creato nella cartella:
             SalvaFile(DocProcessor)
+            Graphics.Dispose()
+            MieiFont.Dispose()
 
         End With
+        DocProcessor.Dispose()
     End Sub
 
 

@@ -646,6 +646,9 @@ Partial Public Class clsStampaModelloSintetico
         g.AddToPageForeground(Pagina)
 
         SalvaFile(MyPdfProcessor)
+        g.Dispose()
+        MyFont.Dispose()
+        MyPdfProcessor.Dispose()
     End Sub
 
 End Class

@@ -97,8 +97,8 @@ Partial Public Class clsStampaModelloSintetico
 
         If Dato(102) = "0" Then Dato(102) = ""
         If Dato(103) = "0" Then Dato(103) = ""
-        If Dato(116) = "0" Then Dato(121) = ""
-        If Dato(216) = "0" Then Dato(221) = ""
+        If Dato(116) = "0" Then Dato(116) = ""
+        If Dato(216) = "0" Then Dato(216) = ""
         If Dato(302) = "0" Then Dato(302) = ""
         If Dato(303) = "0" Then Dato(303) = ""
         If Dato(321) = "0" Then Dato(321) = ""
@@ -444,6 +444,9 @@ Partial Public Class clsStampaModelloSintetico
         '------------------------------------------------
         graphics.AddToPageForeground(page)
         SalvaFile(processor)
+        graphics.Dispose()
+        font.Dispose()
+        processor.Dispose()
     End Sub
     ''' <summary>
     ''' Fills the last page of 9.pdf from one record. Nothing is drawn or saved when Dato(1) is
@@ -517,6 +520,9 @@ Partial Public Class clsStampaModelloSintetico
         '------------------------------------------------
         graphics.AddToPageForeground(page)
         SalvaFile(processor)
+        graphics.Dispose()
+        font.Dispose()
+        processor.Dispose()
     End Sub
     ''' <summary>
     ''' Prints the tax code on the last page of 10.pdf, one character per box. There is no empty
@@ -553,5 +559,8 @@ Partial Public Class clsStampaModelloSintetico
         '------------------------------------------------
         graphics.AddToPageForeground(page)
         SalvaFile(processor)
+        graphics.Dispose()
+        font.Dispose()
+        processor.Dispose()
     End Sub
 End Class

@@ -1,6 +1,6 @@
 // Stand-in for the DevExpress PDF library (DevExpress.Pdf), a commercial product that can't be had here.
 // It covers only what the print DLL (002_DllStampaModelloDev) uses: PdfDocumentProcessor (load, append,
-// save, close, Document.Pages, CreateGraphics), PdfGraphics (DrawString, AddToPageForeground),
+// save, close, Document.Pages, CreateGraphics, Dispose), PdfGraphics (DrawString, AddToPageForeground, Dispose),
 // PdfPage.CropBox and PdfRectangle. The work is handed on to PDFsharp, with the DejaVu fonts.
 using System.Collections.Generic;
 using System.Drawing;
@@ -48,7 +48,7 @@ namespace DevExpress.Pdf
         public IList<PdfPage> Pages { get; } = new List<PdfPage>();
     }
 
-    public class PdfDocumentProcessor
+    public class PdfDocumentProcessor : System.IDisposable
     {
         /// <summary>The open document, or null.</summary>
         public PdfDocument Document { get; private set; }
@@ -69,6 +69,8 @@ namespace DevExpress.Pdf
             Document = null;
         }
 
+        public void Dispose() => CloseDocument();
+
         /// <summary>Adds the file's pages at the end; starts a new empty document when none is open.</summary>
         public void AppendDocument(string fileName)
         {
@@ -88,7 +90,7 @@ namespace DevExpress.Pdf
     }
 
     /// <summary>Collects text; AddToPageForeground puts it onto a page.</summary>
-    public class PdfGraphics
+    public class PdfGraphics : System.IDisposable
     {
         static PdfGraphics()
         {
@@ -107,6 +109,8 @@ namespace DevExpress.Pdf
         readonly List<Text> texts = new List<Text>();
 
         internal PdfGraphics() { }
+
+        public void Dispose() => texts.Clear();
 
         /// <summary>point: in 1/dpi inch from the page's top-left corner; the text's top-left corner goes there.</summary>
         public void DrawString(string text, Font font, Brush brush, PointF point)
