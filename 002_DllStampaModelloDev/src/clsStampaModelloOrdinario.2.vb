@@ -1383,12 +1383,13 @@ Partial Public Class clsStampaModelloOrdinario
         Cursor.Current = Cursors.Default
         Return res
 errori:
-        ' When the answer is "N", processing stops and False is returned, so the caller does not
-        ' treat the incomplete print as done.
+        ' When the answer is "N", processing stops, the wait form closes and False is returned,
+        ' so the caller does not treat the incomplete print as done.
         If GestioneERRORE(Err.Number, Err.Description, "DLLStampaModello - Compare", False) <> "N" Then
             Resume Next
         End If
         res = False
+        frmProg.Close()
         Cursor.Current = Cursors.Default
         Return res
     End Function

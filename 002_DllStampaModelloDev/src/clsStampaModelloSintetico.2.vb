@@ -1232,11 +1232,12 @@ Partial Public Class clsStampaModelloSintetico
         Exit Function
 ErrStampa:
         ' Unless GestioneERRORE answers "N", execution resumes after the failing statement. On "N"
-        ' the cursor is reset and the function returns False.
+        ' the wait form closes, the cursor is reset and the function returns False.
         If GestioneERRORE(Err.Number, Err.Description, "DLLStampaModello - InizioStampa", False) <> "N" Then
             Resume Next
         End If
         IniziaStampa = False
+        frmProg.Close()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
     End Function
