@@ -10,10 +10,16 @@ Public Class StampaModelloOrdinarioTests
 
     <Fact>
     Public Sub StampaIlModelloOrdinarioDiUnaDichiarazione()
+        Dim Temp As String = Environment.GetEnvironmentVariable("TEMP")
+        For Each Vecchio As String In Directory.GetFiles(Temp, "*.pdf")
+            File.Delete(Vecchio)
+        Next
         Dim Pagine As List(Of String) = DichiarazioneDiProva.Pagine(Stampa(New DichiarazioneDiProva(), 0, "PROGRESSIVO", ""))
 
         ' Cover and CT once; per recipient D, G1 (4, 5), G2 (6-8), G3 (9-12); then H and L of VERDI.
         Assert.Equal(24, Pagine.Count)
+        ' Each page is saved to a temporary file of its own, even within the same second.
+        Assert.Equal(24, Directory.GetFiles(Temp, "*.pdf").Length)
         Assert.Contains("ACME SRL", Pagine(0))
         Assert.Contains("ct@acme.it", Pagine(1))
         Dim Attesi As String() = {"VERDI", FormatNumber(11111, 2), FormatNumber(2611, 2), FormatNumber(4701, 2), FormatNumber(5311, 2), "7011",
