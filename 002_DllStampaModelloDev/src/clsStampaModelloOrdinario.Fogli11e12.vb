@@ -1,5 +1,5 @@
 Imports System
-Imports ZallaFenGestioneErrore.clsGestioneErrore
+Imports ZallaFenGestioneErrore
 Imports DevExpress.Pdf
 Imports System.Drawing
 Imports DevExpress.XtraEditors

@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 Imports DevExpress.Pdf
 Imports System.Resources
 
-Imports MondoAbacoGestioneErrore.CErroriAbaco
+Imports ZallaFenGestioneErrore
 
 Partial Public Class clsStampaModelloOrdinario
 

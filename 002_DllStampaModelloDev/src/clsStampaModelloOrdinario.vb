@@ -4,7 +4,7 @@ Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraReports.UI
 Imports DevExpress.XtraPrintingLinks
 Imports System.Drawing.Text
-Imports DLLStampaModello.DllStampaModello
+Imports DllStampaModelloDev
 Imports System.Drawing.Printing
 Imports DevExpress.Pdf
 

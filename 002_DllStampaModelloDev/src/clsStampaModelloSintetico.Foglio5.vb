@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports DevExpress.Pdf
 Imports ADODB
-Imports ZallaFenGestioneErrore.clsGestioneErrori
+Imports ZallaFenGestioneErrore
 
 Partial Public Class clsStampaModelloSintetico
 

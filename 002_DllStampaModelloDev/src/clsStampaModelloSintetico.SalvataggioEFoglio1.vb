@@ -4,7 +4,7 @@ Imports DevExpress.Pdf
 Imports System.Drawing
 Imports ADODB
 
-Imports ZallaFenGestioneErrore.basGestioneErrore
+Imports ZallaFenGestioneErrore
 
 Partial Public Class clsStampaModelloSintetico
 
