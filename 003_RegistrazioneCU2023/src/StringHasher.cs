@@ -12,16 +12,16 @@ using System.Runtime.CompilerServices;
 	{
 		internal static uint ComputeStringHash(string s)
 		{
-			uint num = 2166136261u;
+			uint hash = 2166136261u;
 			if (s != null)
 			{
 				int i = 0;
 				while (i < s.Length)
 				{
-					num = (s[i] ^ num) * 16777619u;
+					hash = (s[i] ^ hash) * 16777619u;
 					i++;
 				}
 			}
-			return num;
+			return hash;
 		}
 	}
