@@ -81,7 +81,7 @@ errh:
     End Function
 
     Private Sub ConvertiDaCU2022()
-        Dim DBTO As New ADODB.Connection
+        Dim DBFROM As New ADODB.Connection
         Dim RSTAnag As New ADODB.Recordset
         Dim RSFROMAnag As New ADODB.Recordset
         Dim ConvertPrima As String
@@ -96,22 +96,22 @@ errh:
             ' Copying only into an empty AB_AZIENDE keeps existing company records from being
             ' duplicated.
             If RSTAnag.EOF = True Then
-                Dim BasePathTO As String
+                Dim BasePathFROM As String
                 ' The previous year's database path is read from the CU2022 registry settings. A
                 ' blank path or a missing file skips the copy silently.
-                BasePathTO = GetSetting("CU2022", "Costanti", "Connessione", "")
-                If Trim(BasePathTO) <> "" Then
-                    If System.IO.File.Exists(BasePathTO) Then
+                BasePathFROM = GetSetting("CU2022", "Costanti", "Connessione", "")
+                If Trim(BasePathFROM) <> "" Then
+                    If System.IO.File.Exists(BasePathFROM) Then
                         Dim BaseStr As String
                         BaseStr = ""
-                        BaseStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & BasePathTO & ";Mode=ReadWrite|Share Deny None;Persist Security Info=False;Jet OLEDB:Database Password=PASSWORD_PLACEHOLDER;"
-                        DBTO.ConnectionString = BaseStr
-                        DBTO.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-                        DBTO.Open()
+                        BaseStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & BasePathFROM & ";Mode=ReadWrite|Share Deny None;Persist Security Info=False;Jet OLEDB:Database Password=PASSWORD_PLACEHOLDER;"
+                        DBFROM.ConnectionString = BaseStr
+                        DBFROM.CursorLocation = ADODB.CursorLocationEnum.adUseServer
+                        DBFROM.Open()
 
                         ' The source is opened read-only, so the previous year's data is never
                         ' changed.
-                        RSFROMAnag.Open("SELECT * FROM AB_AZIENDE", DBTO, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
+                        RSFROMAnag.Open("SELECT * FROM AB_AZIENDE", DBFROM, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
                         Do While RSFROMAnag.EOF = False
                             ' Fields are copied by name, so the source table must contain every
                             ' one of these columns.
@@ -145,7 +145,7 @@ errh:
                             RSFROMAnag.MoveNext()
                         Loop
                         RSFROMAnag.Close()
-                        DBTO.Close()
+                        DBFROM.Close()
 
                     End If
                 End If
@@ -261,7 +261,7 @@ errh:
     Private Function VerificaDimensioneCampo(ByVal Tabella As String, ByVal NOME As String, ByVal Dimensione As Integer) As Boolean
         Dim TestDelta As Boolean
         Dim RSVF As New ADODB.Recordset
-        Dim Settings As ADODB.Field
+        Dim Campo As ADODB.Field
 
 
         VerificaDimensioneCampo = False
@@ -271,9 +271,9 @@ errh:
         ' The field name match ignores case. The result is False both when the field is missing
         ' and when its DefinedSize differs.
         RSVF.Open("[" & Tabella & "]", Base, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
-        For Each Settings In RSVF.Fields
-            If UCase(Settings.Name) = UCase(NOME) Then
-                If Settings.DefinedSize = Dimensione Then
+        For Each Campo In RSVF.Fields
+            If UCase(Campo.Name) = UCase(NOME) Then
+                If Campo.DefinedSize = Dimensione Then
                     TestDelta = True
                     Exit For
                 Else

@@ -19,9 +19,9 @@ Module basGestioneErrore
 
                 strAppoggio = "N"
             Else
-                Dim logic As New ZallaFenGestioneErrore.clsZallaFenGestioneErrore
+                Dim objErrore As New ZallaFenGestioneErrore.clsZallaFenGestioneErrore
                 ' Release defaults to "1.0.0" when the setting is missing.
-                strAppoggio = logic.GestioneErroreRest_Y_N("Programma: CU2023 " & vbCr &
+                strAppoggio = objErrore.GestioneErroreRest_Y_N("Programma: CU2023 " & vbCr &
                                                             "Rel.: " & GetSetting("CU2023", "Costanti", "Rel", "1.0.0") & vbCr &
                                                             "GestioneErrore: " & Dadove & vbCr &
                                                             "Errore: " & Numero & ", " & Descrizione & "")
