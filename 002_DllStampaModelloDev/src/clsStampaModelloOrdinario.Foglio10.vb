@@ -14,15 +14,15 @@ Partial Public Class clsStampaModelloOrdinario
         Dim xmod2 As String = ""
         Dim Riga As Integer = 0
 
-        Dim Stampa As New PdfDocumentProcessor
+        Dim processor As New PdfDocumentProcessor
 
-        Stampa.LoadDocument(PathModelli & "\10.pdf")
+        processor.LoadDocument(PathModelli & "\10.pdf")
         ' All text goes to the last page of the loaded template (pageH7). Nothing drawn through
-        ' BigliaH reaches that page until AddToPageForeground runs at the end.
-        Dim BigliaH As PdfGraphics = Stampa.CreateGraphics()
+        ' graphics reaches that page until AddToPageForeground runs at the end.
+        Dim graphics As PdfGraphics = processor.CreateGraphics()
 
         ' ------ Precedenti
-        Dim pageH7 As PdfPage = Stampa.Document.Pages(Stampa.Document.Pages.Count - 1)
+        Dim pageH7 As PdfPage = processor.Document.Pages(processor.Document.Pages.Count - 1)
         Dim Nero As SolidBrush = Brushes.Black
         ' Lucida Console is fixed-pitch, so strings with the same number of characters take the
         ' same width and padded fields line up in their columns.
@@ -39,7 +39,7 @@ Partial Public Class clsStampaModelloOrdinario
         ' Every position on the page goes through ConvertCoordinates with this page and 96, 96. A
         ' new field must use the same call to land in the same coordinate space as the others.
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(CF, font1, Nero, point2)
+        graphics.DrawString(CF, font1, Nero, point2)
         ' The module number has two boxes. Two characters fill both: "12" puts "1" at x 544 and
         ' "2" at x 560. A single character goes in the right box only: "7" is drawn at x 560. An
         ' empty or longer value leaves both boxes blank.
@@ -48,16 +48,16 @@ Partial Public Class clsStampaModelloOrdinario
             xmod2 = Mid(MODULO, 2, 1)
             point1 = New PointF(544, 27)
             point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-            BigliaH.DrawString(xmod1, font1, Nero, point2)
+            graphics.DrawString(xmod1, font1, Nero, point2)
             point1 = New PointF(560, 27)
             point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-            BigliaH.DrawString(xmod2, font1, Nero, point2)
+            graphics.DrawString(xmod2, font1, Nero, point2)
         Else
             If Len(MODULO) = 1 Then
                 xmod1 = Mid(MODULO, 1, 1)
                 point1 = New PointF(560, 27)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(xmod1, font1, Nero, point2)
+                graphics.DrawString(xmod1, font1, Nero, point2)
             End If
         End If
 
@@ -127,43 +127,43 @@ Partial Public Class clsStampaModelloOrdinario
 
         point1 = New PointF(125, 89)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(801), font1, Nero, point2)
+        graphics.DrawString(Dato(801), font1, Nero, point2)
         point1 = New PointF(212, 89)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(802), font1, Nero, point2)
+        graphics.DrawString(Dato(802), font1, Nero, point2)
         point1 = New PointF(298, 89)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(803), font1, Nero, point2)
+        graphics.DrawString(Dato(803), font1, Nero, point2)
         point1 = New PointF(385, 89)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(804), font1, Nero, point2)
+        graphics.DrawString(Dato(804), font1, Nero, point2)
         point1 = New PointF(471, 89)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(805), font1, Nero, point2)
+        graphics.DrawString(Dato(805), font1, Nero, point2)
         point1 = New PointF(125, 113)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(806), font1, Nero, point2)
+        graphics.DrawString(Dato(806), font1, Nero, point2)
         point1 = New PointF(212, 113)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(807), font1, Nero, point2)
+        graphics.DrawString(Dato(807), font1, Nero, point2)
         point1 = New PointF(298, 113)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(808), font1, Nero, point2)
+        graphics.DrawString(Dato(808), font1, Nero, point2)
         point1 = New PointF(385, 113)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(809), font1, Nero, point2)
+        graphics.DrawString(Dato(809), font1, Nero, point2)
         point1 = New PointF(471, 113)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(810), font1, Nero, point2)
+        graphics.DrawString(Dato(810), font1, Nero, point2)
         point1 = New PointF(125, 137)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(811), font1, Nero, point2)
+        graphics.DrawString(Dato(811), font1, Nero, point2)
         point1 = New PointF(212, 137)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(812), font1, Nero, point2)
+        graphics.DrawString(Dato(812), font1, Nero, point2)
         point1 = New PointF(298, 137)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(813), font1, Nero, point2)
+        graphics.DrawString(Dato(813), font1, Nero, point2)
 
         ' Riga is the y shared by a row of boxes. Fields on the same row written with a literal y,
         ' such as 816 to 819 at 178, must move together with it.
@@ -177,13 +177,13 @@ Partial Public Class clsStampaModelloOrdinario
             If IsDate(Dato(814)) Then
                 point1 = New PointF(135, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Format(CDate(Dato(814)).Day, "00"), font1, Nero, point2)
+                graphics.DrawString(Format(CDate(Dato(814)).Day, "00"), font1, Nero, point2)
                 point1 = New PointF(157, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Format(CDate(Dato(814)).Month, "00"), font1, Nero, point2)
+                graphics.DrawString(Format(CDate(Dato(814)).Month, "00"), font1, Nero, point2)
                 point1 = New PointF(176, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(CDate(Dato(814)).Year, font1, Nero, point2)
+                graphics.DrawString(CDate(Dato(814)).Year, font1, Nero, point2)
             End If
         End If
 
@@ -191,33 +191,33 @@ Partial Public Class clsStampaModelloOrdinario
             If IsDate(Dato(815)) Then
                 point1 = New PointF(218, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Format(CDate(Dato(815)).Day, "00"), font1, Nero, point2)
+                graphics.DrawString(Format(CDate(Dato(815)).Day, "00"), font1, Nero, point2)
                 point1 = New PointF(241, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Format(CDate(Dato(815)).Month, "00"), font1, Nero, point2)
+                graphics.DrawString(Format(CDate(Dato(815)).Month, "00"), font1, Nero, point2)
                 point1 = New PointF(263, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(CDate(Dato(815)).Year, font1, Nero, point2)
+                graphics.DrawString(CDate(Dato(815)).Year, font1, Nero, point2)
             End If
         End If
 
         point1 = New PointF(298, 178)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(816), font1, Nero, point2)
+        graphics.DrawString(Dato(816), font1, Nero, point2)
 
         ' 817 gets its zero check here rather than with the others above, right before it is
         ' drawn.
         If Dato(817) = "0" Then Dato(817) = ""
         point1 = New PointF(384, 178)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(817), font1, Nero, point2)
+        graphics.DrawString(Dato(817), font1, Nero, point2)
         point1 = New PointF(435, 178)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
         ' 818 is converted only for drawing; the array element keeps the value it came with.
-        BigliaH.DrawString(DaBooleanAX(Dato(818)), font1, Nero, point2)
+        graphics.DrawString(DaBooleanAX(Dato(818)), font1, Nero, point2)
         point1 = New PointF(456, 178)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(819), font1, Nero, point2)
+        graphics.DrawString(Dato(819), font1, Nero, point2)
 
         ' Split codes follow. Each holds two parts around its first "-" and fills two boxes on the
         ' row at Riga.
@@ -237,13 +237,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(820), 1, J - 1) = "0" Then Dato(820) = ""
                 point1 = New PointF(131, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(820), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(820), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(820)) Then
                 If Trim(Mid(Dato(820), J + 1, 255)) = "0" Then Dato(820) = ""
                 point1 = New PointF(153, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(820), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(820), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
@@ -253,13 +253,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(821), 1, J - 1) = "0" Then Dato(821) = ""
                 point1 = New PointF(176, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(821), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(821), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(821)) Then
                 If Trim(Mid(Dato(821), J + 1, 255)) = "0" Then Dato(821) = ""
                 point1 = New PointF(204, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(821), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(821), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
@@ -269,53 +269,53 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(822), 1, J - 1) = "0" Then Dato(822) = ""
                 point1 = New PointF(227, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(822), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(822), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(822)) Then
                 If Trim(Mid(Dato(822), J + 1, 255)) = "0" Then Dato(822) = ""
                 point1 = New PointF(254, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(822), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(822), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
         ' Riga is still 226 here, and these literal rows must stay equal to it.
         point1 = New PointF(276, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(823), font1, Nero, point2)
+        graphics.DrawString(Dato(823), font1, Nero, point2)
         point1 = New PointF(319, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(824), font1, Nero, point2)
+        graphics.DrawString(Dato(824), font1, Nero, point2)
         point1 = New PointF(413, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(825), font1, Nero, point2)
+        graphics.DrawString(Dato(825), font1, Nero, point2)
         point1 = New PointF(438, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(826), font1, Nero, point2)
+        graphics.DrawString(Dato(826), font1, Nero, point2)
         point1 = New PointF(457, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(827), font1, Nero, point2)
+        graphics.DrawString(Dato(827), font1, Nero, point2)
         point1 = New PointF(478, 226)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(828), font1, Nero, point2)
+        graphics.DrawString(Dato(828), font1, Nero, point2)
         point1 = New PointF(125, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(829), font1, Nero, point2)
+        graphics.DrawString(Dato(829), font1, Nero, point2)
         point1 = New PointF(166, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(830), font1, Nero, point2)
+        graphics.DrawString(Dato(830), font1, Nero, point2)
         point1 = New PointF(258, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(831), font1, Nero, point2)
+        graphics.DrawString(Dato(831), font1, Nero, point2)
         point1 = New PointF(283, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(832), font1, Nero, point2)
+        graphics.DrawString(Dato(832), font1, Nero, point2)
         point1 = New PointF(377, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(833), font1, Nero, point2)
+        graphics.DrawString(Dato(833), font1, Nero, point2)
         point1 = New PointF(420, 281)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(834), font1, Nero, point2)
+        graphics.DrawString(Dato(834), font1, Nero, point2)
         ' The split codes on this row follow the same rules as the 820 to 822 block, including a
         ' zero part clearing the element.
         Riga = 334
@@ -326,13 +326,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(835), 1, J - 1) = "0" Then Dato(835) = ""
                 point1 = New PointF(135, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(835), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(835), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(835)) Then
                 If Trim(Mid(Dato(835), J + 1, 255)) = "0" Then Dato(835) = ""
                 point1 = New PointF(157, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(835), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(835), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
@@ -342,13 +342,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(836), 1, J - 1) = "0" Then Dato(836) = ""
                 point1 = New PointF(178, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(836), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(836), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(836)) Then
                 If Trim(Mid(Dato(836), J + 1, 255)) = "0" Then Dato(836) = ""
                 point1 = New PointF(212, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(836), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(836), J + 1, 255)), font1, Nero, point2)
             End If
         End If
         If Dato(837) <> "-" Then
@@ -357,74 +357,74 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(837), 1, J - 1) = "0" Then Dato(837) = ""
                 point1 = New PointF(238, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(837), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(837), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(837)) Then
                 If Trim(Mid(Dato(837), J + 1, 255)) = "0" Then Dato(837) = ""
                 point1 = New PointF(261, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(837), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(837), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
         point1 = New PointF(283, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(838), font1, Nero, point2)
+        graphics.DrawString(Dato(838), font1, Nero, point2)
         point1 = New PointF(327, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(839), font1, Nero, point2)
+        graphics.DrawString(Dato(839), font1, Nero, point2)
         point1 = New PointF(413, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(840), font1, Nero, point2)
+        graphics.DrawString(Dato(840), font1, Nero, point2)
         point1 = New PointF(498, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(841), font1, Nero, point2)
+        graphics.DrawString(Dato(841), font1, Nero, point2)
         point1 = New PointF(520, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(842), font1, Nero, point2)
+        graphics.DrawString(Dato(842), font1, Nero, point2)
         point1 = New PointF(540, 334)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(843), font1, Nero, point2)
+        graphics.DrawString(Dato(843), font1, Nero, point2)
 
         point1 = New PointF(125, 376)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(844), font1, Nero, point2)
+        graphics.DrawString(Dato(844), font1, Nero, point2)
         point1 = New PointF(232, 376)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(845), font1, Nero, point2)
+        graphics.DrawString(Dato(845), font1, Nero, point2)
         point1 = New PointF(275, 376)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(846), font1, Nero, point2)
+        graphics.DrawString(Dato(846), font1, Nero, point2)
         point1 = New PointF(376, 376)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(847), font1, Nero, point2)
+        graphics.DrawString(Dato(847), font1, Nero, point2)
         point1 = New PointF(422, 376)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(848), font1, Nero, point2)
+        graphics.DrawString(Dato(848), font1, Nero, point2)
         point1 = New PointF(125, 425)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(849), font1, Nero, point2)
+        graphics.DrawString(Dato(849), font1, Nero, point2)
         point1 = New PointF(213, 425)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(850), font1, Nero, point2)
+        graphics.DrawString(Dato(850), font1, Nero, point2)
         point1 = New PointF(240, 425)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(851), font1, Nero, point2)
+        graphics.DrawString(Dato(851), font1, Nero, point2)
         point1 = New PointF(329, 425)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(852), font1, Nero, point2)
+        graphics.DrawString(Dato(852), font1, Nero, point2)
         point1 = New PointF(374, 425)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(853), font1, Nero, point2)
+        graphics.DrawString(Dato(853), font1, Nero, point2)
         point1 = New PointF(125, 473)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(854), font1, Nero, point2)
+        graphics.DrawString(Dato(854), font1, Nero, point2)
         point1 = New PointF(175, 473)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(855), font1, Nero, point2)
+        graphics.DrawString(Dato(855), font1, Nero, point2)
         point1 = New PointF(226, 472)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(856), font1, Nero, point2)
+        graphics.DrawString(Dato(856), font1, Nero, point2)
 
         ' The split-code rules of the 820 block apply to 857, 858 and 859.
         Riga = 502
@@ -434,13 +434,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(857), 1, J - 1) = "0" Then Dato(857) = ""
                 point1 = New PointF(135, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(857), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(857), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(857)) Then
                 If Trim(Mid(Dato(857), J + 1, 255)) = "0" Then Dato(857) = ""
                 point1 = New PointF(157, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(857), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(857), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
@@ -450,13 +450,13 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(858), 1, J - 1) = "0" Then Dato(858) = ""
                 point1 = New PointF(211, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(858), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(858), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(858)) Then
                 If Trim(Mid(Dato(858), J + 1, 255)) = "0" Then Dato(858) = ""
                 point1 = New PointF(231, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(858), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(858), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
@@ -466,64 +466,64 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(859), 1, J - 1) = "0" Then Dato(859) = ""
                 point1 = New PointF(291, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(859), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(859), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(859)) Then
                 If Trim(Mid(Dato(859), J + 1, 255)) = "0" Then Dato(859) = ""
                 point1 = New PointF(310, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(859), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(859), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
         point1 = New PointF(334, 502)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(860), font1, Nero, point2)
+        graphics.DrawString(Dato(860), font1, Nero, point2)
         point1 = New PointF(406, 502)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(861), font1, Nero, point2)
+        graphics.DrawString(Dato(861), font1, Nero, point2)
         point1 = New PointF(484, 502)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(862), font1, Nero, point2)
+        graphics.DrawString(Dato(862), font1, Nero, point2)
         point1 = New PointF(125, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(863), font1, Nero, point2)
+        graphics.DrawString(Dato(863), font1, Nero, point2)
         point1 = New PointF(147, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(864), font1, Nero, point2)
+        graphics.DrawString(Dato(864), font1, Nero, point2)
         point1 = New PointF(166, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(865), font1, Nero, point2)
+        graphics.DrawString(Dato(865), font1, Nero, point2)
         point1 = New PointF(204, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(866), font1, Nero, point2)
+        graphics.DrawString(Dato(866), font1, Nero, point2)
         point1 = New PointF(406, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(867), font1, Nero, point2)
+        graphics.DrawString(Dato(867), font1, Nero, point2)
         point1 = New PointF(463, 538)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(868), font1, Nero, point2)
+        graphics.DrawString(Dato(868), font1, Nero, point2)
         point1 = New PointF(125, 592)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(869), font1, Nero, point2)
+        graphics.DrawString(Dato(869), font1, Nero, point2)
         point1 = New PointF(215, 592)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(870), font1, Nero, point2)
+        graphics.DrawString(Dato(870), font1, Nero, point2)
         point1 = New PointF(244, 592)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(871), font1, Nero, point2)
+        graphics.DrawString(Dato(871), font1, Nero, point2)
         point1 = New PointF(330, 592)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(872), font1, Nero, point2)
+        graphics.DrawString(Dato(872), font1, Nero, point2)
         point1 = New PointF(406, 592)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(873), font1, Nero, point2)
+        graphics.DrawString(Dato(873), font1, Nero, point2)
         ' The 874 box and the parts of 875 share this row. 876 to 878 repeat its y as the literal
         ' 646.
         Riga = 646
         point1 = New PointF(132, Riga)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(874), font1, Nero, point2)
+        graphics.DrawString(Dato(874), font1, Nero, point2)
 
         ' Same split-code rule as above: a lone "-" draws nothing, and without a dash the whole
         ' value goes in the right box.
@@ -533,37 +533,37 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(875), 1, J - 1) = "0" Then Dato(875) = ""
                 point1 = New PointF(193, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(875), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(875), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(875)) Then
                 If Trim(Mid(Dato(875), J + 1, 255)) = "0" Then Dato(875) = ""
                 point1 = New PointF(217, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(875), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(875), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
         point1 = New PointF(284, 646)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(876), font1, Nero, point2)
+        graphics.DrawString(Dato(876), font1, Nero, point2)
         point1 = New PointF(413, 646)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(877), font1, Nero, point2)
+        graphics.DrawString(Dato(877), font1, Nero, point2)
         point1 = New PointF(471, 646)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(878), font1, Nero, point2)
+        graphics.DrawString(Dato(878), font1, Nero, point2)
         point1 = New PointF(125, 676)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(879), font1, Nero, point2)
+        graphics.DrawString(Dato(879), font1, Nero, point2)
         point1 = New PointF(190, 676)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(880), font1, Nero, point2)
+        graphics.DrawString(Dato(880), font1, Nero, point2)
         point1 = New PointF(413, 676)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(881), font1, Nero, point2)
+        graphics.DrawString(Dato(881), font1, Nero, point2)
         point1 = New PointF(471, 676)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(882), font1, Nero, point2)
+        graphics.DrawString(Dato(882), font1, Nero, point2)
         ' 883 and the fields from 884 to 889 share this row; the literal 730 below must follow
         ' Riga.
         Riga = 730
@@ -575,58 +575,58 @@ Partial Public Class clsStampaModelloOrdinario
                 If Mid(Dato(883), 1, J - 1) = "0" Then Dato(883) = ""
                 point1 = New PointF(133, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Mid(Dato(883), 1, J - 1), font1, Nero, point2)
+                graphics.DrawString(Mid(Dato(883), 1, J - 1), font1, Nero, point2)
             End If
             If J < Len(Dato(883)) Then
                 If Trim(Mid(Dato(883), J + 1, 255)) = "0" Then Dato(883) = ""
                 point1 = New PointF(155, Riga)
                 point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-                BigliaH.DrawString(Trim(Mid(Dato(883), J + 1, 255)), font1, Nero, point2)
+                graphics.DrawString(Trim(Mid(Dato(883), J + 1, 255)), font1, Nero, point2)
             End If
         End If
 
         point1 = New PointF(175, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(884), font1, Nero, point2)
+        graphics.DrawString(Dato(884), font1, Nero, point2)
         point1 = New PointF(278, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(885), font1, Nero, point2)
+        graphics.DrawString(Dato(885), font1, Nero, point2)
         point1 = New PointF(305, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(886), font1, Nero, point2)
+        graphics.DrawString(Dato(886), font1, Nero, point2)
         point1 = New PointF(399, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(887), font1, Nero, point2)
+        graphics.DrawString(Dato(887), font1, Nero, point2)
         point1 = New PointF(442, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(888), font1, Nero, point2)
+        graphics.DrawString(Dato(888), font1, Nero, point2)
         point1 = New PointF(535, 730)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
         ' DaBooleanAX is applied at draw time here, on the element already overwritten at the top.
-        BigliaH.DrawString(DaBooleanAX(Dato(889)), font1, Nero, point2)
+        graphics.DrawString(DaBooleanAX(Dato(889)), font1, Nero, point2)
         point1 = New PointF(125, 784)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(890), font1, Nero, point2)
+        graphics.DrawString(Dato(890), font1, Nero, point2)
         point1 = New PointF(226, 784)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(891), font1, Nero, point2)
+        graphics.DrawString(Dato(891), font1, Nero, point2)
         point1 = New PointF(377, 784)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(892), font1, Nero, point2)
+        graphics.DrawString(Dato(892), font1, Nero, point2)
         point1 = New PointF(471, 784)
         point2 = BasCostanti.ConvertCoordinates(point1, pageH7, 96, 96)
-        BigliaH.DrawString(Dato(893), font1, Nero, point2)
+        graphics.DrawString(Dato(893), font1, Nero, point2)
 
-        ' Every DrawString on BigliaH must come before this call, which places the drawn content
+        ' Every DrawString on graphics must come before this call, which places the drawn content
         ' on pageH7. Text drawn after it would not be on the page when the file is saved.
-        BigliaH.AddToPageForeground(pageH7)
+        graphics.AddToPageForeground(pageH7)
 
         ' SalvaFile receives the processor after the page content has been added, so the saved
         ' file contains all the fields drawn above.
-        SalvaFile(Stampa)
-        BigliaH.Dispose()
+        SalvaFile(processor)
+        graphics.Dispose()
         font1.Dispose()
-        Stampa.Dispose()
+        processor.Dispose()
 
     End Sub
 

@@ -13,7 +13,7 @@ Partial Public Class clsStampaModelloOrdinario
         Dim Mod1 As String = ""
         Dim Mod2 As String = ""
         Dim Pagina As Integer
-        Dim pdfViewer As DevExpress.Pdf.PdfDocumentProcessor
+        Dim pdfProcessor As DevExpress.Pdf.PdfDocumentProcessor
         Dim pdfGraphics As DevExpress.Pdf.PdfGraphics
         Dim pdfPages As IList(Of DevExpress.Pdf.PdfPage)
         Dim pdfPage As DevExpress.Pdf.PdfPage
@@ -24,15 +24,15 @@ Partial Public Class clsStampaModelloOrdinario
         Dim pdfPoint As New PointF
         Dim winPoint As New PointF
 
-        pdfViewer = New DevExpress.Pdf.PdfDocumentProcessor
+        pdfProcessor = New DevExpress.Pdf.PdfDocumentProcessor
         ' The template for this sheet is read from the PathModelli folder. All coordinates below
         ' depend on that file's layout, so a new template version means re-measuring every
         ' position.
-        pdfViewer.LoadDocument(PathModelli & "\13.pdf")
+        pdfProcessor.LoadDocument(PathModelli & "\13.pdf")
         ' Drawing goes into this graphics object and stays off the page until it is added to the
         ' page foreground at the end.
-        pdfGraphics = pdfViewer.CreateGraphics
-        pdfPages = pdfViewer.Document.Pages
+        pdfGraphics = pdfProcessor.CreateGraphics
+        pdfPages = pdfProcessor.Document.Pages
         ' Only the last page of the template is written. A template with no pages makes the index
         ' -1 and throws.
         pdfPage = pdfPages(pdfPages.Count - 1)
@@ -397,10 +397,10 @@ Partial Public Class clsStampaModelloOrdinario
         ' blank template.
         pdfGraphics.AddToPageForeground(pdfPage)
 
-        SalvaFile(pdfViewer)
+        SalvaFile(pdfProcessor)
         pdfGraphics.Dispose()
         myFont.Dispose()
-        pdfViewer.Dispose()
+        pdfProcessor.Dispose()
 
     End Sub
 

@@ -12,12 +12,12 @@ Partial Public Class clsStampaModelloOrdinario
     ''' needs at least 776 entries. Blanking and formatting overwrite the caller's array in place.
     ''' </summary>
     Public Sub CreaFoglio8(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String)
-        Dim mdr As New PdfDocumentProcessor
-        mdr.LoadDocument(PathModelli & "\8.pdf")
+        Dim processor As New PdfDocumentProcessor
+        processor.LoadDocument(PathModelli & "\8.pdf")
 
-        Dim gr As PdfGraphics = mdr.CreateGraphics()
+        Dim gr As PdfGraphics = processor.CreateGraphics()
 
-        Dim pg As IList(Of PdfPage) = mdr.Document.Pages
+        Dim pg As IList(Of PdfPage) = processor.Document.Pages
         ' Fields are drawn only on the template's last page, so the page count of 8.pdf decides
         ' which page gets filled.
         Dim p1 As PdfPage = pg(pg.Count - 1)
@@ -220,10 +220,10 @@ Partial Public Class clsStampaModelloOrdinario
         ' happen before SalvaFile.
         gr.AddToPageForeground(p1)
 
-        SalvaFile(mdr)
+        SalvaFile(processor)
         gr.Dispose()
         f.Dispose()
-        mdr.Dispose()
+        processor.Dispose()
 
     End Sub
 
