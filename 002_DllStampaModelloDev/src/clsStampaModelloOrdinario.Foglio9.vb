@@ -12,9 +12,9 @@ Partial Public Class clsStampaModelloOrdinario
     ''' array needs at least 13, because indexes 1 to 12 are drawn and index 0 is never read.
     ''' </summary>
     Public Sub CreaFoglio9(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String, ByVal DatoG1() As String, ByVal DatoG2() As String, ByVal DatoG3() As String, ByVal DatoG4() As String, ByVal DatoG5() As String)
-        'tariffario
-        Dim Tariffa1 As String = ""
-        Dim Tariffa2 As String = ""
+        'modulo
+        Dim Modulo1 As String = ""
+        Dim Modulo2 As String = ""
 
         Dim Colonna As Short
         Dim Riga As Short
@@ -46,23 +46,23 @@ Partial Public Class clsStampaModelloOrdinario
         ' the right-hand box at 560, so it sits right-aligned. An empty value or one longer than
         ' two characters prints nothing.
         If Len(MODULO) = 2 Then
-            Tariffa1 = Mid(MODULO, 1, 1)
-            Tariffa2 = Mid(MODULO, 2, 1)
+            Modulo1 = Mid(MODULO, 1, 1)
+            Modulo2 = Mid(MODULO, 2, 1)
 
             posizDocX1 = New PointF(544, 27)
             posizDocX2 = BasCostanti.ConvertCoordinates(posizDocX1, page, 96, 96)
-            graphics.DrawString(Tariffa1, font, Mybrush, posizDocX2)
+            graphics.DrawString(Modulo1, font, Mybrush, posizDocX2)
 
             posizDocX1 = New PointF(560, 27)
             posizDocX2 = BasCostanti.ConvertCoordinates(posizDocX1, page, 96, 96)
-            graphics.DrawString(Tariffa2, font, Mybrush, posizDocX2)
+            graphics.DrawString(Modulo2, font, Mybrush, posizDocX2)
 
         ElseIf Len(MODULO) = 1 Then
-            Tariffa1 = Mid(MODULO, 1, 1)
+            Modulo1 = Mid(MODULO, 1, 1)
 
             posizDocX1 = New PointF(560, 27)
             posizDocX2 = BasCostanti.ConvertCoordinates(posizDocX1, page, 96, 96)
-            graphics.DrawString(Tariffa1, font, Mybrush, posizDocX2)
+            graphics.DrawString(Modulo1, font, Mybrush, posizDocX2)
 
         End If
 
