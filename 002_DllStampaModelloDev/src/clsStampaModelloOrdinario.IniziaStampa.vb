@@ -58,13 +58,13 @@ Partial Public Class clsStampaModelloOrdinario
         Dim IndirizzoAZ As String = ""
         Dim CodiceAttivita As String = ""
         Dim CodiceSede As String = ""
-        Dim ANNOd As String = ""
+        Dim DataFirma As String = ""
 
         Dim rsLocale As New ADODB.Recordset
         Dim rsLocale1 As New ADODB.Recordset
         Dim rsLocale2 As New ADODB.Recordset
         Dim rsLocale3 As New ADODB.Recordset
-        Dim InSecurInternet As String = ""
+        Dim RCasiParticolari As String = ""
         Dim STATOP As String = ""
 
         PDFPrincipale = New PdfDocumentProcessor
@@ -79,8 +79,8 @@ Partial Public Class clsStampaModelloOrdinario
         ' closing Base and returns False.
         res = ControllaEsistenzaModelli(Path)
         If res = True Then
-            Dim EsisteCSV As Boolean
-            Dim FASE As String
+            Dim EsisteSoluzione As Boolean
+            Dim FiltroCampoOrdinamento As String
 
             ' Stays all empty strings on the normal path. It is the company code passed to the
             ' contact page when no CT row exists.
@@ -99,8 +99,8 @@ Partial Public Class clsStampaModelloOrdinario
 
             ' Test mode is offered only when this solution file exists, which limits it to the
             ' development machine.
-            EsisteCSV = File.Exists("C:\Lavori\ZallaFen\CU2023\CU2023.sln")
-            If EsisteCSV = True Then
+            EsisteSoluzione = File.Exists("C:\Lavori\ZallaFen\CU2023\CU2023.sln")
+            If EsisteSoluzione = True Then
                 ' vbDefaultButton2 makes No the default, so pressing Enter prints real data, not
                 ' the test copy.
                 If MsgBox("Stampa di prova?", vbInformation + vbYesNo + vbDefaultButton2, "") = vbYes Then
@@ -129,7 +129,7 @@ Partial Public Class clsStampaModelloOrdinario
                     IndirizzoAZ = "X"
                     CodiceAttivita = "X"
                     CodiceSede = "X"
-                    InSecurInternet = "X"
+                    RCasiParticolari = "X"
 
                     SvuotaCampiTest(ElaboraCampiFrontespizio, 0, ElaboraCampiFrontespizio.Length)
                     SvuotaCampiTest(CFAZ, 0, CFAZ.Length)
@@ -236,7 +236,7 @@ Partial Public Class clsStampaModelloOrdinario
 
                 ' Only these two optional values are checked for NULL. When NULL, they stay "".
                 If IsDBNull(rsLocale.Fields("RCASIPARTICOLARI").Value) = False Then
-                    InSecurInternet = rsLocale.Fields("RCASIPARTICOLARI").Value
+                    RCasiParticolari = rsLocale.Fields("RCASIPARTICOLARI").Value
                 End If
                 If IsDBNull(rsLocale.Fields("CFSOSTSUBENTR").Value) = False Then
                     STATOP = rsLocale.Fields("CFSOSTSUBENTR").Value
@@ -311,7 +311,7 @@ Partial Public Class clsStampaModelloOrdinario
 
                 ' The signing date read here is printed on every recipient's D page, in slots
                 ' 40..42.
-                ANNOd = rsLocale.Fields("DATAFIRMA").Value
+                DataFirma = rsLocale.Fields("DATAFIRMA").Value
 
                 ' A NULL signature becomes an empty string.
                 If IsDBNull(rsLocale.Fields("FIRMASTINT").Value) = False Then
@@ -325,7 +325,7 @@ Partial Public Class clsStampaModelloOrdinario
                     FIRMA = ""
                 End If
 
-                ElaboraCampiFrontespizio(22) = InSecurInternet
+                ElaboraCampiFrontespizio(22) = RCasiParticolari
             End If
             rsLocale.Close()
             rsLocale = Nothing
@@ -371,14 +371,14 @@ Partial Public Class clsStampaModelloOrdinario
             ' STAMPO I CF ISCRITTI NELLA APPOSITA TABELLA     *******************************************************
             Cursor.Current = Cursors.WaitCursor
             rsLocale = New ADODB.Recordset
-            FASE = ""
+            FiltroCampoOrdinamento = ""
             ' The sort name is looked up among D's real columns before it is joined into the SQL,
             ' so only an existing column name reaches ORDER BY and the filter. The lookup runs
             ' even without a filter because ORDER BY always needs the column.
             Dim ColonnaOrdinamento As String = ColonnaDellaTabellaD(CampoDOrdinamento)
             ' The filter value is compared as a text literal, with single quotes doubled.
-            If CampoOrdinamentoDaStampare <> "" Then FASE = " AND " & ColonnaOrdinamento & "='" & Replace(CampoOrdinamentoDaStampare, "'", "''") & "'"
-            rsLocale.Open("SELECT * FROM D WHERE ID=" & Val(Idc) & "  AND CodiceAz='" & Replace(CodiceAzienda, "'", "''") & "'" & FiltroSingoloprogessivo & FASE & " ORDER BY " & ColonnaOrdinamento, Base, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
+            If CampoOrdinamentoDaStampare <> "" Then FiltroCampoOrdinamento = " AND " & ColonnaOrdinamento & "='" & Replace(CampoOrdinamentoDaStampare, "'", "''") & "'"
+            rsLocale.Open("SELECT * FROM D WHERE ID=" & Val(Idc) & "  AND CodiceAz='" & Replace(CodiceAzienda, "'", "''") & "'" & FiltroSingoloprogessivo & FiltroCampoOrdinamento & " ORDER BY " & ColonnaOrdinamento, Base, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
             ' One pass per recipient. Every inner recordset is closed before MoveNext, so the same
             ' variables can be reopened for the next recipient.
             Do While rsLocale.EOF = False
@@ -451,11 +451,11 @@ Partial Public Class clsStampaModelloOrdinario
                 ElaboraCampiD(40) = ""
                 ElaboraCampiD(41) = ""
                 ElaboraCampiD(42) = ""
-                If Len(ANNOd) > 0 Then
-                    If IsDate(ANNOd) Then
-                        ElaboraCampiD(40) = Format(CDate(ANNOd).Day, "00")
-                        ElaboraCampiD(41) = Format(CDate(ANNOd).Month, "00")
-                        ElaboraCampiD(42) = CDate(ANNOd).Year
+                If Len(DataFirma) > 0 Then
+                    If IsDate(DataFirma) Then
+                        ElaboraCampiD(40) = Format(CDate(DataFirma).Day, "00")
+                        ElaboraCampiD(41) = Format(CDate(DataFirma).Month, "00")
+                        ElaboraCampiD(42) = CDate(DataFirma).Year
                     End If
                 End If
 
