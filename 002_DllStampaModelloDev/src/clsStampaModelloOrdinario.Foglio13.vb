@@ -12,7 +12,7 @@ Partial Public Class clsStampaModelloOrdinario
     Public Sub CreaFoglio13(ByVal Dato As String(), ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String)
         Dim Mod1 As String = ""
         Dim Mod2 As String = ""
-        Dim Pagina As Integer
+        Dim Riga As Integer
         Dim pdfProcessor As DevExpress.Pdf.PdfDocumentProcessor
         Dim pdfGraphics As DevExpress.Pdf.PdfGraphics
         Dim pdfPages As IList(Of DevExpress.Pdf.PdfPage)
@@ -62,333 +62,333 @@ Partial Public Class clsStampaModelloOrdinario
         End If
 
 
-        ' Pagina holds the vertical position of the current row of boxes, not a page number. Rows
+        ' Riga holds the vertical position of the current row of boxes. Rows
         ' are mostly about 36 units apart (95, 131, 167, ...), and the x values are the left edges
         ' of the columns.
-        Pagina = 95
+        Riga = 95
 
-        pdfPoint = New PointF(131, Pagina)
+        pdfPoint = New PointF(131, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(1), myFont, Brush, winPoint)
 
 
-        Pagina = 131
+        Riga = 131
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(225, Pagina)
+        pdfPoint = New PointF(225, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' This is a tick-box field: the value goes through DaBooleanAX instead of amount
         ' formatting.
         pdfGraphics.DrawString(DaBooleanAX(Dato(3)), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' Amounts in the main rows all use width 18 with 2 as the last argument. Keeping these
         ' arguments equal within a column keeps the column aligned.
         pdfGraphics.DrawString(FormattaADestra(Dato(4), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(5), 18, 2), myFont, Brush, winPoint)
 
-        Pagina = 167
+        Riga = 167
 
-        pdfPoint = New PointF(131, Pagina)
+        pdfPoint = New PointF(131, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(6), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(7), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(8), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(9), 18, 2), myFont, Brush, winPoint)
 
         'COMPETENZE ANNO PRECEDENTE
-        Pagina = 203
+        Riga = 203
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(10), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(11), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(12), 18, 2), myFont, Brush, winPoint)
 
         'COMPETENZE ALTRO EX
-        Pagina = 239
+        Riga = 239
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(13), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(14), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(15), 18, 2), myFont, Brush, winPoint)
 
 
         'CONGUAGLIO AL NUCLEO
-        Pagina = 275
+        Riga = 275
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(16), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(17), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(18), 18, 2), myFont, Brush, winPoint)
 
         'CONGUAGLIO ALTRO
-        Pagina = 311
+        Riga = 311
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(19), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(20), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(21), 18, 2), myFont, Brush, winPoint)
 
         'SOMME EROGATE IN ECCESSO
-        Pagina = 346
+        Riga = 346
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(22), 18, 2), myFont, Brush, winPoint)
 
 
         'DETRAZIONI FRUIZIONE DIRETTA-SCONTI FISCALI
-        Pagina = 383
+        Riga = 383
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' These two values are drawn exactly as received, with no FormattaADestra call. Any
         ' formatting or alignment has to be done by the caller.
         pdfGraphics.DrawString(Dato(29), myFont, Brush, winPoint)
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(30), myFont, Brush, winPoint)
 
         'CREDITI D'IMPOSTA RESIDUI ANNI PRECEDENTI
-        Pagina = 419
+        Riga = 419
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' These values are also drawn as received.
         pdfGraphics.DrawString(Dato(32), myFont, Brush, winPoint)
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(33), myFont, Brush, winPoint)
 
         'ALTRI CREDITI
-        Pagina = 455
+        Riga = 455
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(34), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(35), 18, 2), myFont, Brush, winPoint)
 
         ' The tick-box in this row sits at x 464, not at the 466 used by the amount column.
-        pdfPoint = New PointF(464, Pagina)
+        pdfPoint = New PointF(464, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(DaBooleanAX(Dato(36)), myFont, Brush, winPoint)
 
         'IMPOSTE SOSTITUTIVE
-        Pagina = 491
+        Riga = 491
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(37), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(38), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(39), 18, 2), myFont, Brush, winPoint)
 
         'SCELTA FORFETARIA DESTRA
-        Pagina = 532
+        Riga = 532
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(41), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(42), 18, 2), myFont, Brush, winPoint)
 
         'SCELTA FORFETARIA DESTRA
-        Pagina = 556
+        Riga = 556
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(52), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(53), 18, 2), myFont, Brush, winPoint)
 
         'ACCONTI
-        Pagina = 579
-        pdfPoint = New PointF(168, Pagina)
+        Riga = 579
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(54), 18, 2), myFont, Brush, winPoint)
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(55), 18, 2), myFont, Brush, winPoint)
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(56), 18, 2), myFont, Brush, winPoint)
 
         'SOMME A RIMBORSO/RATEIZZAZIONE
-        Pagina = 604
+        Riga = 604
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(57), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(58), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(59), 18, 2), myFont, Brush, winPoint)
 
         'RATE SALDO
-        Pagina = 628
+        Riga = 628
 
-        pdfPoint = New PointF(168, Pagina)
+        pdfPoint = New PointF(168, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(60), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(312, Pagina)
+        pdfPoint = New PointF(312, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(61), 18, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(466, Pagina)
+        pdfPoint = New PointF(466, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(62), 18, 2), myFont, Brush, winPoint)
 
         'DELEGA PAGAMENTO MOD.F24
-        Pagina = 658
+        Riga = 658
 
-        pdfPoint = New PointF(140, Pagina)
+        pdfPoint = New PointF(140, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' This row of the payment section prints three raw values and no amounts.
         pdfGraphics.DrawString(Dato(71), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(291, Pagina)
+        pdfPoint = New PointF(291, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(72), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(444, Pagina)
+        pdfPoint = New PointF(444, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(73), myFont, Brush, winPoint)
 
-        Pagina = 695
+        Riga = 695
 
-        pdfPoint = New PointF(140, Pagina)
+        pdfPoint = New PointF(140, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' From here the amount boxes are narrower, so width 13 is passed instead of 18. Column x
         ' positions also differ from the rows above.
         pdfGraphics.DrawString(Dato(101), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(291, Pagina)
+        pdfPoint = New PointF(291, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(102), 13, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(377, Pagina)
+        pdfPoint = New PointF(377, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(103), 13, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(477, Pagina)
+        pdfPoint = New PointF(477, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(104), 13, 2), myFont, Brush, winPoint)
 
-        Pagina = 719
+        Riga = 719
 
-        pdfPoint = New PointF(140, Pagina)
+        pdfPoint = New PointF(140, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(Dato(105), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(291, Pagina)
+        pdfPoint = New PointF(291, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(106), 13, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(377, Pagina)
+        pdfPoint = New PointF(377, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(107), 13, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(477, Pagina)
+        pdfPoint = New PointF(477, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(108), 13, 2), myFont, Brush, winPoint)
 
         'FIRME
-        Pagina = 773
+        Riga = 773
 
-        pdfPoint = New PointF(157, Pagina)
+        pdfPoint = New PointF(157, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         ' The rows in this block use width 11 and their own x positions. Widening them risks
         ' running into the next box.
         pdfGraphics.DrawString(FormattaADestra(Dato(131), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(257, Pagina)
+        pdfPoint = New PointF(257, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(132), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(396, Pagina)
+        pdfPoint = New PointF(396, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(133), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(490, Pagina)
+        pdfPoint = New PointF(490, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(134), 11, 2), myFont, Brush, winPoint)
 
-        Pagina = 809
+        Riga = 809
 
-        pdfPoint = New PointF(157, Pagina)
+        pdfPoint = New PointF(157, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(135), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(257, Pagina)
+        pdfPoint = New PointF(257, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(136), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(396, Pagina)
+        pdfPoint = New PointF(396, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(137), 11, 2), myFont, Brush, winPoint)
 
-        pdfPoint = New PointF(490, Pagina)
+        pdfPoint = New PointF(490, Riga)
         winPoint = ConvertCoordinates(pdfPoint, pdfPage, 96, 96)
         pdfGraphics.DrawString(FormattaADestra(Dato(138), 11, 2), myFont, Brush, winPoint)
 
