@@ -16,7 +16,7 @@ Partial Public Class clsStampaModelloOrdinario
         Dim Messaggio As String = ""
         Dim PrimaCifra As String = ""
         Dim SecondaCifra As String = ""
-        Dim ascisse As Integer = 0
+        Dim Riga As Integer = 0
 
         Dim processor As New PdfDocumentProcessor()
         processor.LoadDocument(PathModelli + "\11.pdf")
@@ -58,9 +58,9 @@ Partial Public Class clsStampaModelloOrdinario
             graph.DrawString(PrimaCifra, _Font, myBrush, elemento)
         End If
 
-        ' ascisse is the second PointF value and is shared by every field on a row.
-        ascisse = 82
-        punto = New PointF(137 + 0, ascisse)
+        ' Riga is the y of a row and is shared by every field on it.
+        Riga = 82
+        punto = New PointF(137 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(FormattaADestra(Dato(894), 23, 2), _Font, myBrush, elemento)
 
@@ -69,7 +69,7 @@ Partial Public Class clsStampaModelloOrdinario
         If Len(Dato(895)) = 0 Then
             Dato(895) = "0"
         End If
-        punto = New PointF(275 + 0, ascisse)
+        punto = New PointF(275 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(DaBooleanAX(Dato(895)), _Font, myBrush, elemento)
         ' Values look like "12-ABC". The first two characters go to x 303 and the trimmed text
@@ -79,12 +79,12 @@ Partial Public Class clsStampaModelloOrdinario
         If Dato(896) <> "-" Then
             IndiceCampo = InStr(1, Dato(896), "-")
             If IndiceCampo > 0 Then
-                punto = New PointF(303 + 0, ascisse)
+                punto = New PointF(303 + 0, Riga)
                 elemento = ConvertCoordinates(punto, currentPage, 96, 96)
                 graph.DrawString(FormattaADestra(Mid(Dato(896), 1, 2), 4, 2), _Font, myBrush, elemento)
             End If
             If IndiceCampo < Len(Dato(896)) Then
-                punto = New PointF(333 + 0, ascisse)
+                punto = New PointF(333 + 0, Riga)
                 elemento = ConvertCoordinates(punto, currentPage, 96, 96)
                 graph.DrawString(Trim(Mid(Dato(896), IndiceCampo + 1, 255)), _Font, myBrush, elemento)
             End If
@@ -93,12 +93,12 @@ Partial Public Class clsStampaModelloOrdinario
         If Dato(897) <> "-" Then
             IndiceCampo = InStr(1, Dato(897), "-")
             If IndiceCampo > 0 Then
-                punto = New PointF(368 + 0, ascisse)
+                punto = New PointF(368 + 0, Riga)
                 elemento = ConvertCoordinates(punto, currentPage, 96, 96)
                 graph.DrawString(FormattaADestra(Mid(Dato(897), 1, 2), 4, 2), _Font, myBrush, elemento)
             End If
             If IndiceCampo < Len(Dato(897)) Then
-                punto = New PointF(399 + 0, ascisse)
+                punto = New PointF(399 + 0, Riga)
                 elemento = ConvertCoordinates(punto, currentPage, 96, 96)
                 graph.DrawString(Trim(Mid(Dato(897), IndiceCampo + 1, 255)), _Font, myBrush, elemento)
             End If
@@ -113,7 +113,7 @@ Partial Public Class clsStampaModelloOrdinario
                 Dato(IndiceCampo) = FormattaADestra(Dato(IndiceCampo), 11, 2)
             End If
         Next IndiceCampo
-        ' The literal 82 equals ascisse here, so both must change together if the row moves.
+        ' The literal 82 equals Riga here, so both must change together if the row moves.
         punto = New PointF(435 + 0, 82)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(898), _Font, myBrush, elemento) 'TOTALE CREDITI
@@ -208,7 +208,7 @@ Partial Public Class clsStampaModelloOrdinario
         Dim Messaggio As String = ""
         Dim PrimaCifra As String = ""
         Dim SecondaCifra As String = ""
-        Dim ascisse As Integer = 0
+        Dim Riga As Integer = 0
 
         Dim processor As New PdfDocumentProcessor()
         processor.LoadDocument(PathModelli + "\12.pdf")
@@ -246,179 +246,179 @@ Partial Public Class clsStampaModelloOrdinario
 
         ' The first row holds Dato(1) to Dato(19) starting at x 154. The rows below start one box
         ' further left, at x 130.
-        ascisse = 58
-        punto = New PointF(154 + 0, ascisse)
+        Riga = 58
+        punto = New PointF(154 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(1), _Font, myBrush, elemento)
-        punto = New PointF(176 + 0, ascisse)
+        punto = New PointF(176 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(2), _Font, myBrush, elemento)
-        punto = New PointF(199 + 0, ascisse)
+        punto = New PointF(199 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(3), _Font, myBrush, elemento)
-        punto = New PointF(221 + 0, ascisse)
+        punto = New PointF(221 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(4), _Font, myBrush, elemento)
-        punto = New PointF(243 + 0, ascisse)
+        punto = New PointF(243 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(5), _Font, myBrush, elemento)
-        punto = New PointF(263 + 0, ascisse)
+        punto = New PointF(263 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(6), _Font, myBrush, elemento)
-        punto = New PointF(285 + 0, ascisse)
+        punto = New PointF(285 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(7), _Font, myBrush, elemento)
-        punto = New PointF(307 + 0, ascisse)
+        punto = New PointF(307 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(8), _Font, myBrush, elemento)
-        punto = New PointF(327 + 0, ascisse)
+        punto = New PointF(327 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(9), _Font, myBrush, elemento)
-        punto = New PointF(349 + 0, ascisse)
+        punto = New PointF(349 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(10), _Font, myBrush, elemento)
-        punto = New PointF(373 + 0, ascisse)
+        punto = New PointF(373 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(11), _Font, myBrush, elemento)
-        punto = New PointF(394 + 0, ascisse)
+        punto = New PointF(394 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(12), _Font, myBrush, elemento)
-        punto = New PointF(415 + 0, ascisse)
+        punto = New PointF(415 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(13), _Font, myBrush, elemento)
-        punto = New PointF(438 + 0, ascisse)
+        punto = New PointF(438 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(14), _Font, myBrush, elemento)
-        punto = New PointF(458 + 0, ascisse)
+        punto = New PointF(458 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(15), _Font, myBrush, elemento)
-        punto = New PointF(481 + 0, ascisse)
+        punto = New PointF(481 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(16), _Font, myBrush, elemento)
-        punto = New PointF(501 + 0, ascisse)
+        punto = New PointF(501 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(17), _Font, myBrush, elemento)
-        punto = New PointF(523 + 0, ascisse)
+        punto = New PointF(523 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(18), _Font, myBrush, elemento)
-        punto = New PointF(544 + 0, ascisse)
+        punto = New PointF(544 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(19), _Font, myBrush, elemento)
 
         ' The second row holds Dato(20) to Dato(39), twenty boxes on the same x grid as the first
         ' row plus the extra box at 130.
-        ascisse = 82
-        punto = New PointF(130 + 0, ascisse)
+        Riga = 82
+        punto = New PointF(130 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(20), _Font, myBrush, elemento)
-        punto = New PointF(154 + 0, ascisse)
+        punto = New PointF(154 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(21), _Font, myBrush, elemento)
-        punto = New PointF(176 + 0, ascisse)
+        punto = New PointF(176 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(22), _Font, myBrush, elemento)
-        punto = New PointF(199 + 0, ascisse)
+        punto = New PointF(199 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(23), _Font, myBrush, elemento)
-        punto = New PointF(221 + 0, ascisse)
+        punto = New PointF(221 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(24), _Font, myBrush, elemento)
-        punto = New PointF(243 + 0, ascisse)
+        punto = New PointF(243 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(25), _Font, myBrush, elemento)
-        punto = New PointF(263 + 0, ascisse)
+        punto = New PointF(263 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(26), _Font, myBrush, elemento)
-        punto = New PointF(285 + 0, ascisse)
+        punto = New PointF(285 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(27), _Font, myBrush, elemento)
-        punto = New PointF(307 + 0, ascisse)
+        punto = New PointF(307 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(28), _Font, myBrush, elemento)
-        punto = New PointF(327 + 0, ascisse)
+        punto = New PointF(327 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(29), _Font, myBrush, elemento)
-        punto = New PointF(349 + 0, ascisse)
+        punto = New PointF(349 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(30), _Font, myBrush, elemento)
-        punto = New PointF(373 + 0, ascisse)
+        punto = New PointF(373 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(31), _Font, myBrush, elemento)
-        punto = New PointF(394 + 0, ascisse)
+        punto = New PointF(394 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(32), _Font, myBrush, elemento)
-        punto = New PointF(415 + 0, ascisse)
+        punto = New PointF(415 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(33), _Font, myBrush, elemento)
-        punto = New PointF(438 + 0, ascisse)
+        punto = New PointF(438 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(34), _Font, myBrush, elemento)
-        punto = New PointF(458 + 0, ascisse)
+        punto = New PointF(458 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(35), _Font, myBrush, elemento)
-        punto = New PointF(481 + 0, ascisse)
+        punto = New PointF(481 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(36), _Font, myBrush, elemento)
-        punto = New PointF(501 + 0, ascisse)
+        punto = New PointF(501 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(37), _Font, myBrush, elemento)
-        punto = New PointF(523 + 0, ascisse)
+        punto = New PointF(523 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(38), _Font, myBrush, elemento)
-        punto = New PointF(544 + 0, ascisse)
+        punto = New PointF(544 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(39), _Font, myBrush, elemento)
 
 
         ' The third row holds Dato(40) to Dato(55). Its last two boxes sit at x 431 and 453, off
         ' the 438 and 458 grid used by the rows above.
-        ascisse = 106
-        punto = New PointF(130 + 0, ascisse)
+        Riga = 106
+        punto = New PointF(130 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(40), _Font, myBrush, elemento)
-        punto = New PointF(154 + 0, ascisse)
+        punto = New PointF(154 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(41), _Font, myBrush, elemento)
-        punto = New PointF(176 + 0, ascisse)
+        punto = New PointF(176 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(42), _Font, myBrush, elemento)
-        punto = New PointF(198 + 0, ascisse)
+        punto = New PointF(198 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(43), _Font, myBrush, elemento)
-        punto = New PointF(220 + 0, ascisse)
+        punto = New PointF(220 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(44), _Font, myBrush, elemento)
-        punto = New PointF(243 + 0, ascisse)
+        punto = New PointF(243 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(45), _Font, myBrush, elemento)
-        punto = New PointF(263 + 0, ascisse)
+        punto = New PointF(263 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(46), _Font, myBrush, elemento)
-        punto = New PointF(285 + 0, ascisse)
+        punto = New PointF(285 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(47), _Font, myBrush, elemento)
-        punto = New PointF(307 + 0, ascisse)
+        punto = New PointF(307 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(48), _Font, myBrush, elemento)
-        punto = New PointF(327 + 0, ascisse)
+        punto = New PointF(327 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(49), _Font, myBrush, elemento)
-        punto = New PointF(349 + 0, ascisse)
+        punto = New PointF(349 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(50), _Font, myBrush, elemento)
-        punto = New PointF(373 + 0, ascisse)
+        punto = New PointF(373 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(51), _Font, myBrush, elemento)
-        punto = New PointF(394 + 0, ascisse)
+        punto = New PointF(394 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(52), _Font, myBrush, elemento)
-        punto = New PointF(415 + 0, ascisse)
+        punto = New PointF(415 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(53), _Font, myBrush, elemento)
-        punto = New PointF(431 + 0, ascisse)
+        punto = New PointF(431 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(54), _Font, myBrush, elemento)
-        punto = New PointF(453 + 0, ascisse)
+        punto = New PointF(453 + 0, Riga)
         elemento = ConvertCoordinates(punto, currentPage, 96, 96)
         graph.DrawString(Dato(55), _Font, myBrush, elemento)
 
