@@ -13,7 +13,6 @@ Partial Public Class clsStampaModelloOrdinario
     ''' <remarks></remarks>
     Public Sub CreaFoglio11(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String)
         Dim IndiceCampo As Short = 0
-        Dim Messaggio As String = ""
         Dim PrimaCifra As String = ""
         Dim SecondaCifra As String = ""
         Dim Riga As Integer = 0
@@ -204,8 +203,6 @@ Partial Public Class clsStampaModelloOrdinario
     ''' <param name="Dato"></param>
     ''' <remarks></remarks>
     Public Sub CreaFoglio12(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String)
-        Dim IndiceCampo As Short = 0
-        Dim Messaggio As String = ""
         Dim PrimaCifra As String = ""
         Dim SecondaCifra As String = ""
         Dim Riga As Integer = 0

@@ -15,14 +15,11 @@ Partial Public Class clsStampaModelloOrdinario
         Dim i As Short
         Dim Modulo1 As String
         Dim Modulo2 As String
-        Dim j As Integer
 
 
         Modulo1 = ""
         Modulo2 = ""
 
-
-        j = 0
 
         Rem Trova file nella cartella corretta
         Dim Path As String
