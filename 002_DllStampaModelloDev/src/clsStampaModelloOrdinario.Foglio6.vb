@@ -14,8 +14,8 @@ Partial Public Class clsStampaModelloOrdinario
         Dim Modulop1 As String = ""
         Dim Modulop2 As String = ""
         Dim pdfprocessor As New PdfDocumentProcessor
-        ' Chr(92) is a backslash, so the file read is 6.pdf inside the folder held in PathModelli.
-        pdfprocessor.LoadDocument(PathModelli & Chr(92) & "6.pdf")
+        ' The file read is 6.pdf inside the folder held in PathModelli.
+        pdfprocessor.LoadDocument(PathModelli & "\6.pdf")
         Dim gr As PdfGraphics = pdfprocessor.CreateGraphics()
         Dim pdfpages As IList(Of PdfPage) = pdfprocessor.Document.Pages
         ' Text is drawn on the last page of the loaded template; with a one-page 6.pdf that is its
