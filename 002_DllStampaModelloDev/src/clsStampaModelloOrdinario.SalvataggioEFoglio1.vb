@@ -24,18 +24,18 @@ Partial Public Class clsStampaModelloOrdinario
     Optional CartellaDestinazioneSingoliFile As String = "", Optional StampaSingola As Boolean = False)
         On Error GoTo Errori
         Dim PathDesktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-        Dim Temporaneo As Integer
+        Dim NumeroCopia As Integer
         Dim CartellaOK As String
-        Dim File As String
+        Dim PrimoNomeFile As String
         Dim FileSenzaEstensione As String
         Dim FileTemporaneo As String
 
-        Temporaneo = 1
+        NumeroCopia = 1
 
 
         FileSenzaEstensione = ""
 
-        File = NomeFile
+        PrimoNomeFile = NomeFile
 
         If Len(NomeFile) = 0 Then
             NomeFile = PathDesktop + "\Modello_CU_" + AnnoModelloStampa + ".pdf"
@@ -49,22 +49,22 @@ Partial Public Class clsStampaModelloOrdinario
             End If
         End If
 
-        File = NomeFile
+        PrimoNomeFile = NomeFile
 
         ' The base name always comes from the first candidate, not the last one tried, so
         ' successive attempts are "Modello_CU_<anno>- Copia(1).pdf", then "- Copia(2).pdf",
         ' and so on until a free name turns up. Existing files are never overwritten.
         Do While IO.File.Exists(NomeFile)
-            FileSenzaEstensione = Path.GetFileName(File)
+            FileSenzaEstensione = Path.GetFileName(PrimoNomeFile)
             ' Replace removes every ".pdf" in the name and is case-sensitive, so a name ending
             ' in ".PDF" keeps its extension here.
             FileSenzaEstensione = Replace(FileSenzaEstensione, ".pdf", "")
-            CartellaOK = Path.GetDirectoryName(File) + "\"
+            CartellaOK = Path.GetDirectoryName(PrimoNomeFile) + "\"
 
 
-            FileTemporaneo = CartellaOK + FileSenzaEstensione + "- Copia(" & CStr(Temporaneo) & ").pdf"
+            FileTemporaneo = CartellaOK + FileSenzaEstensione + "- Copia(" & CStr(NumeroCopia) & ").pdf"
 
-            Temporaneo = Temporaneo + 1
+            NumeroCopia = NumeroCopia + 1
             NomeFile = FileTemporaneo
         Loop
 
@@ -92,39 +92,39 @@ Errori:
     End Sub
 
     Private Sub SalvaFile(ByVal Processor As PdfDocumentProcessor)
-        Dim t As String
-        t = ""
+        Dim NomeFileTemporaneo As String
+        NomeFileTemporaneo = ""
         Try
             ' The temporary name is the current date and time, converted to a string with its
             ' separators and spaces stripped, plus "PDF", the page's number and ".pdf". The
             ' number keeps apart the pages saved within the same second.
-            t = Now
-            t = Replace(t, "/", "")
-            t = Replace(t, "\", "")
-            t = Replace(t, ":", "")
-            t = Replace(t, ".", "")
-            t = Replace(t, ".", "")
-            t = Replace(t, " ", "")
+            NomeFileTemporaneo = Now
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, "/", "")
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, "\", "")
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, ":", "")
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, ".", "")
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, ".", "")
+            NomeFileTemporaneo = Replace(NomeFileTemporaneo, " ", "")
             Pagine = Pagine + 1
-            t = Trim(t) + "PDF" + Format(Pagine, "00") + ".pdf"
-            t = StrTmp + "\" + t
+            NomeFileTemporaneo = Trim(NomeFileTemporaneo) + "PDF" + Format(Pagine, "00") + ".pdf"
+            NomeFileTemporaneo = StrTmp + "\" + NomeFileTemporaneo
 
             ' This deletes a leftover file with the same name before saving. If the delete
             ' fails, a message is shown and the save is still attempted.
-            If File.Exists(t) = True Then
+            If File.Exists(NomeFileTemporaneo) = True Then
                 Try
-                    Kill(t)
+                    Kill(NomeFileTemporaneo)
                 Catch ex As Exception
                     Cursor.Current = Cursors.Default
                     MsgBox(ex.Message, vbInformation, "SalvaFile")
                 End Try
             End If
 
-            Processor.SaveDocument(t)
+            Processor.SaveDocument(NomeFileTemporaneo)
 
             ' Returns only once the saved file is visible on disk. If it never appears, this
             ' loop does not end.
-            Do While File.Exists(t) = False
+            Do While File.Exists(NomeFileTemporaneo) = False
             Loop
             frmProg.Refresh()
             ' The page's own processor is closed before its file is appended. PDFPrincipale
@@ -133,7 +133,7 @@ Errori:
 
             ' Pages appear in the final document in the order the CreaFoglio methods are
             ' called.
-            PDFPrincipale.AppendDocument(t)
+            PDFPrincipale.AppendDocument(NomeFileTemporaneo)
 
         Catch ex As Exception
             Cursor.Current = Cursors.Default
