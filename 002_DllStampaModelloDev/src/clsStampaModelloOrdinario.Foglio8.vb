@@ -20,7 +20,7 @@ Partial Public Class clsStampaModelloOrdinario
         Dim pg As IList(Of PdfPage) = processor.Document.Pages
         ' Fields are drawn only on the template's last page, so the page count of 8.pdf decides
         ' which page gets filled.
-        Dim p1 As PdfPage = pg(pg.Count - 1)
+        Dim page As PdfPage = pg(pg.Count - 1)
 
         ' Lucida Console is fixed-width, so padded strings keep their digits aligned inside the
         ' printed boxes.
@@ -38,9 +38,9 @@ Partial Public Class clsStampaModelloOrdinario
         wPos = New PointF
 
         Pos = New PointF(128, 27)
-        ' Every position is given in 96 DPI units for both axes and converted against p1. A new
+        ' Every position is given in 96 DPI units for both axes and converted against page. A new
         ' template means remeasuring every pair.
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(CF, f, myBrush, wPos)
 
         ' MODULO fills two one-character boxes at x 544 and 560. A single character goes in the
@@ -50,16 +50,16 @@ Partial Public Class clsStampaModelloOrdinario
             s = Mid(MODULO, 1, 1)
             s2 = Mid(MODULO, 2, 1)
             Pos = New PointF(544, 27)
-            wPos = ConvertCoordinates(Pos, p1, 96, 96)
+            wPos = ConvertCoordinates(Pos, page, 96, 96)
             gr.DrawString(s, f, myBrush, wPos)
 
             Pos = New PointF(560, 27)
-            wPos = ConvertCoordinates(Pos, p1, 96, 96)
+            wPos = ConvertCoordinates(Pos, page, 96, 96)
             gr.DrawString(s2, f, myBrush, wPos)
         ElseIf Len(MODULO) = 1 Then
             s = Mid(MODULO, 1, 1)
             Pos = New PointF(560, 27)
-            wPos = ConvertCoordinates(Pos, p1, 96, 96)
+            wPos = ConvertCoordinates(Pos, page, 96, 96)
             gr.DrawString(s, f, myBrush, wPos)
         End If
 
@@ -97,128 +97,128 @@ Partial Public Class clsStampaModelloOrdinario
         Dato(775) = FormattaADestra(Dato(775), 18, 2)
 
         Pos = New PointF(126, 76)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(701), f, myBrush, wPos)
 
         Pos = New PointF(219, 76)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(702), f, myBrush, wPos)
 
         Pos = New PointF(291, 76)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(703), f, myBrush, wPos)
 
         Pos = New PointF(349, 76)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(704), f, myBrush, wPos)
 
         Pos = New PointF(126, 100)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(705), f, myBrush, wPos)
 
         Pos = New PointF(349, 100)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(DaBooleanAX(Dato(706)), f, myBrush, wPos)
 
         Pos = New PointF(125, 124)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(707), f, myBrush, wPos)
 
         Pos = New PointF(125, 148)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(708), f, myBrush, wPos)
 
         Pos = New PointF(219, 148)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(709), f, myBrush, wPos)
 
         Pos = New PointF(291, 148)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(710), f, myBrush, wPos)
 
         Pos = New PointF(348, 148)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(711), f, myBrush, wPos)
 
         Pos = New PointF(125, 172)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(712), f, myBrush, wPos)
 
         Pos = New PointF(348, 172)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(DaBooleanAX(Dato(713)), f, myBrush, wPos)
 
         Pos = New PointF(125, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(741), f, myBrush, wPos)
 
         Pos = New PointF(161, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(742), f, myBrush, wPos)
 
         Pos = New PointF(255, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(743), f, myBrush, wPos)
 
         Pos = New PointF(291, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(744), f, myBrush, wPos)
 
         Pos = New PointF(384, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(745), f, myBrush, wPos)
 
         Pos = New PointF(420, 208)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(746), f, myBrush, wPos)
 
         Pos = New PointF(125, 245)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(761), f, myBrush, wPos)
 
         Pos = New PointF(236, 245)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(762), f, myBrush, wPos)
 
         Pos = New PointF(346, 245)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(763), f, myBrush, wPos)
 
         Pos = New PointF(456, 245)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(764), f, myBrush, wPos)
 
         Pos = New PointF(125, 281)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(765), f, myBrush, wPos)
 
         Pos = New PointF(236, 281)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(766), f, myBrush, wPos)
 
         Pos = New PointF(125, 317)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(771), f, myBrush, wPos)
 
         Pos = New PointF(236, 317)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(772), f, myBrush, wPos)
 
         Pos = New PointF(346, 317)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(773), f, myBrush, wPos)
 
         Pos = New PointF(125, 353)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(774), f, myBrush, wPos)
 
         Pos = New PointF(236, 353)
-        wPos = ConvertCoordinates(Pos, p1, 96, 96)
+        wPos = ConvertCoordinates(Pos, page, 96, 96)
         gr.DrawString(Dato(775), f, myBrush, wPos)
 
         ' Nothing drawn shows on the page until the graphics go onto its foreground. This has to
         ' happen before SalvaFile.
-        gr.AddToPageForeground(p1)
+        gr.AddToPageForeground(page)
 
         SalvaFile(processor)
         gr.Dispose()
