@@ -12,8 +12,8 @@ Partial Public Class clsStampaModelloSintetico
     ''' so it needs at least 13 elements, and index 0 is never printed.
     ''' </summary>
     Public Sub CreaFoglio5(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String, ByVal DatoG1() As String, ByVal DatoG2() As String, ByVal DatoG3() As String, ByVal DatoG4() As String, ByVal DatoG5() As String)
-        Dim CodeComune As String = ""
-        Dim TipoForma As String = ""
+        Dim Modulo2 As String = ""
+        Dim Modulo1 As String = ""
 
         Dim MyPdfProcessor As PdfDocumentProcessor = New PdfDocumentProcessor()
         MyPdfProcessor.LoadDocument(PathModelli & "\5.pdf")
@@ -25,10 +25,10 @@ Partial Public Class clsStampaModelloSintetico
         ' Brushes.Black is a shared System.Drawing brush and must not be disposed here.
         Dim SolidBrush As SolidBrush = Brushes.Black
 
-        Dim Pagine As IList(Of PdfPage) = MyPdfProcessor.Document.Pages
+        Dim PaginePdf As IList(Of PdfPage) = MyPdfProcessor.Document.Pages
         ' Only the last page of the loaded template receives text. Any earlier pages are saved
         ' unchanged.
-        Dim Pagina As PdfPage = Pagine(Pagine.Count - 1)
+        Dim Pagina As PdfPage = PaginePdf(PaginePdf.Count - 1)
 
         Dim Point As PointF = New Point()
         Dim PointReturn As PointF = New Point()
@@ -46,23 +46,23 @@ Partial Public Class clsStampaModelloSintetico
         ' and "A" at x 560. A single character goes into the right-hand box at 560. Any other
         ' length, including empty, prints nothing.
         If Len(MODULO) = 2 Then
-            TipoForma = Mid(MODULO, 1, 1)
-            CodeComune = Mid(MODULO, 2, 1)
+            Modulo1 = Mid(MODULO, 1, 1)
+            Modulo2 = Mid(MODULO, 2, 1)
 
             Point = New PointF(544, 27)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(TipoForma, MyFont, SolidBrush, PointReturn)
+            g.DrawString(Modulo1, MyFont, SolidBrush, PointReturn)
 
             Point = New PointF(560, 27)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(CodeComune, MyFont, SolidBrush, PointReturn)
+            g.DrawString(Modulo2, MyFont, SolidBrush, PointReturn)
 
         ElseIf Len(MODULO) = 1 Then
-            TipoForma = Mid(MODULO, 1, 1)
+            Modulo1 = Mid(MODULO, 1, 1)
 
             Point = New PointF(560, 27)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(TipoForma, MyFont, SolidBrush, PointReturn)
+            g.DrawString(Modulo1, MyFont, SolidBrush, PointReturn)
 
         End If
 
@@ -175,10 +175,10 @@ Partial Public Class clsStampaModelloSintetico
         ' The month grid has twelve boxes 14 units apart, starting at x 394, so month 12 lands at
         ' 394 + 11 × 14 = 548. DatoG1(1) is the first box.
         i = 394
-        For mji = 1 To 12
+        For mese = 1 To 12
             Point = New PointF(i, POS_Y)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(DatoG1(mji), MyFont, SolidBrush, PointReturn)
+            g.DrawString(DatoG1(mese), MyFont, SolidBrush, PointReturn)
             i = i + 14
         Next
 
@@ -314,10 +314,10 @@ Partial Public Class clsStampaModelloSintetico
         ' This grid starts at x 150, so its twelve boxes run to 150 + 11 × 14 = 304. That stays
         ' left of Dato(39) at x 348.
         i = 150
-        For mji = 1 To 12
+        For mese = 1 To 12
             Point = New PointF(i, POS_Y)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(DatoG2(mji), MyFont, SolidBrush, PointReturn)
+            g.DrawString(DatoG2(mese), MyFont, SolidBrush, PointReturn)
             i = i + 14
         Next
         Point = New PointF(348, POS_Y)
@@ -327,10 +327,10 @@ Partial Public Class clsStampaModelloSintetico
         POS_Y = 375
         ' This grid starts at x 128, so it spans 128 to 282.
         i = 128
-        For mji = 1 To 12
+        For mese = 1 To 12
             Point = New PointF(i, POS_Y)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(DatoG3(mji), MyFont, SolidBrush, PointReturn)
+            g.DrawString(DatoG3(mese), MyFont, SolidBrush, PointReturn)
             i = i + 14
         Next
         Point = New PointF(348, POS_Y)
@@ -347,10 +347,10 @@ Partial Public Class clsStampaModelloSintetico
         g.DrawString(Dato(43), MyFont, SolidBrush, PointReturn)
         ' This grid starts at x 328, so it spans 328 to 482.
         i = 328
-        For mji = 1 To 12
+        For mese = 1 To 12
             Point = New PointF(i, POS_Y)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(DatoG4(mji), MyFont, SolidBrush, PointReturn)
+            g.DrawString(DatoG4(mese), MyFont, SolidBrush, PointReturn)
             i = i + 14
         Next
 
@@ -378,10 +378,10 @@ Partial Public Class clsStampaModelloSintetico
         ' This grid uses the same columns as DatoG2 (150 to 304). Dato(51) at x 340 follows after
         ' it.
         i = 150
-        For mji = 1 To 12
+        For mese = 1 To 12
             Point = New PointF(i, POS_Y)
             PointReturn = ConvertCoordinates(Point, Pagina, 96, 96)
-            g.DrawString(DatoG5(mji), MyFont, SolidBrush, PointReturn)
+            g.DrawString(DatoG5(mese), MyFont, SolidBrush, PointReturn)
             i = i + 14
         Next
         Point = New PointF(340, POS_Y)
