@@ -30,8 +30,8 @@ Partial Public Class clsStampaModelloSintetico
         ' unchanged.
         Dim Pagina As PdfPage = PaginePdf(PaginePdf.Count - 1)
 
-        Dim Point As PointF = New Point()
-        Dim PointReturn As PointF = New Point()
+        Dim Point As PointF = New PointF()
+        Dim PointReturn As PointF = New PointF()
 
         Dim i As Short
         Dim POS_Y As Short
