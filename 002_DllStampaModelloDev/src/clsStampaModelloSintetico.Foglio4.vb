@@ -17,8 +17,8 @@ Partial Public Class clsStampaModelloSintetico
     ''' </summary>
     Public Sub CreaFoglio4(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String, ByVal DatoG() As String)
 
-        Dim StringR1 As String = ""
-        Dim StringS1 As String = ""
+        Dim Modulo1 As String = ""
+        Dim Modulo2 As String = ""
 
         Dim PosizioneY As Short
 
@@ -58,30 +58,30 @@ Partial Public Class clsStampaModelloSintetico
             If Len(MODULO) = 2 Then
 
                 ' Assegnazione della prima stringa
-                StringR1 = Mid(MODULO, 1, 1)
+                Modulo1 = Mid(MODULO, 1, 1)
                 ' Mid is 1-based, so positions 1 and 2 are the first and second characters.
-                StringS1 = Mid(MODULO, 2, 1)
+                Modulo2 = Mid(MODULO, 2, 1)
 
                 PointrelPage = New PointF(544, 27)
                 PointAbsPage = BasCostanti.ConvertCoordinates(PointrelPage, page, 96, 96)
 
-                Graphics.DrawString(StringR1, MieiFont, UnBrush, PointAbsPage)
+                Graphics.DrawString(Modulo1, MieiFont, UnBrush, PointAbsPage)
 
                 PointrelPage = New PointF(560, 27)
                 PointAbsPage = BasCostanti.ConvertCoordinates(PointrelPage, page, 96, 96)
 
-                Graphics.DrawString(StringS1, MieiFont, UnBrush, PointAbsPage)
+                Graphics.DrawString(Modulo2, MieiFont, UnBrush, PointAbsPage)
 
             ElseIf Len(MODULO) = 1 Then
 
                 ' Assegnazione della prima stringa
-                StringR1 = Mid(MODULO, 1, 1)
+                Modulo1 = Mid(MODULO, 1, 1)
 
                 PointrelPage = New PointF(560, 27)
 
                 PointAbsPage = BasCostanti.ConvertCoordinates(PointrelPage, page, 96, 96)
 
-                Graphics.DrawString(StringR1, MieiFont, UnBrush, PointAbsPage)
+                Graphics.DrawString(Modulo1, MieiFont, UnBrush, PointAbsPage)
 
             End If
 

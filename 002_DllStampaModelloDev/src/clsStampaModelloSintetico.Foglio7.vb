@@ -42,21 +42,21 @@ Partial Public Class clsStampaModelloSintetico
             ' the right-hand box so it reads right-aligned. An empty or longer value prints
             ' nothing.
             If Len(MODULO) = 2 Then
-                Dim a1 As String = Mid(MODULO, 1, 1)
-                Dim a2 As String = Mid(MODULO, 2, 1)
+                Dim Modulo1 As String = Mid(MODULO, 1, 1)
+                Dim Modulo2 As String = Mid(MODULO, 2, 1)
 
                 PointCoord = New PointF(544, 27)
                 Pc = BasCostanti.ConvertCoordinates(PointCoord, lastPage)
-                graphics.DrawString(a1, font, brush, Pc)
+                graphics.DrawString(Modulo1, font, brush, Pc)
 
                 PointCoord = New PointF(560, 27)
                 Pc = BasCostanti.ConvertCoordinates(PointCoord, lastPage)
-                graphics.DrawString(a2, font, brush, Pc)
+                graphics.DrawString(Modulo2, font, brush, Pc)
             ElseIf Len(MODULO) = 1 Then
-                Dim a1 As String = Mid(MODULO, 1, 1)
+                Dim Modulo1 As String = Mid(MODULO, 1, 1)
                 PointCoord = New PointF(560, 27)
                 Pc = BasCostanti.ConvertCoordinates(PointCoord, lastPage)
-                graphics.DrawString(a1, font, brush, Pc)
+                graphics.DrawString(Modulo1, font, brush, Pc)
             End If
 
             ' Each Riga value is the Y of one form line. Fields on the same line share it and
