@@ -31,7 +31,7 @@ Partial Public Class clsStampaModelloSintetico
         Dim F5R040(0 To 12) As String
         Dim F5R044(0 To 12) As String
         Dim F5R050(0 To 12) As String
-        Dim F6(0 To 421) As String
+        Dim myF8(0 To 421) As String
 
         Dim myF7(0 To 138) As String
 
@@ -56,7 +56,7 @@ Partial Public Class clsStampaModelloSintetico
         Dim recF2 As New ADODB.Recordset
         Dim recF3 As New ADODB.Recordset
 
-        Dim Treg2 As Boolean = False
+        Dim HaRigheH As Boolean = False
 
         ' Each call starts a new document processor, replacing any previous one.
         PDFPrincipale = New PdfDocumentProcessor()
@@ -176,8 +176,8 @@ Partial Public Class clsStampaModelloSintetico
                 Call CreaFoglio9(myF1)
                 Call CreaFoglio10(CFSPEZZATO)
 
-                SvuotaCampiTest(F6, 1, F6.Length)
-                Call CreaFoglio8(F6, "1", "1", "XXX")
+                SvuotaCampiTest(myF8, 1, myF8.Length)
+                Call CreaFoglio8(myF8, "1", "1", "XXX")
 
 
 
@@ -292,15 +292,15 @@ Partial Public Class clsStampaModelloSintetico
         'Start D
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         rec = New ADODB.Recordset
-        Dim FLtro As String
-        FLtro = ""
+        Dim FiltroCampoOrdinamento As String
+        FiltroCampoOrdinamento = ""
         ' An empty CampoOrdinamentoDaStampare means no filter on the sort column. Otherwise only
         ' rows whose sort column equals that value are printed.
         If CampoOrdinamentoDaStampare <> "" Then
-            FLtro = " AND " & CampoOrdinamentoSql & "='" & Replace(CampoOrdinamentoDaStampare, "'", "''") & "'"
+            FiltroCampoOrdinamento = " AND " & CampoOrdinamentoSql & "='" & Replace(CampoOrdinamentoDaStampare, "'", "''") & "'"
         End If
         ' Each recipient row produces its own set of pages, in the order of the sort column.
-        rec.Open("SELECT * FROM D " & "WHERE ID=" & Idc & "  AND CodiceAz='" & CodiceAzienda & "'" & FiltroSingoloprogessivo & FLtro & " ORDER BY " & CampoOrdinamentoSql & "", Base, 1, 1)
+        rec.Open("SELECT * FROM D " & "WHERE ID=" & Idc & "  AND CodiceAz='" & CodiceAzienda & "'" & FiltroSingoloprogessivo & FiltroCampoOrdinamento & " ORDER BY " & CampoOrdinamentoSql & "", Base, 1, 1)
 
         Dim LnCf As Integer
 
@@ -965,13 +965,13 @@ Partial Public Class clsStampaModelloSintetico
                 ' Annotations come from the G3 row of the same module. With no row, or a null
                 ' value, page 6 gets an empty text.
                 recD.Open("SELECT * FROM G3 " & "WHERE ID=" & Idc & " And CodiceAz='" & CodiceAzienda & "' AND PROGRESSIVO=" & rec.Fields("PROGRESSIVO").Value & " AND MODULO=" & recF2.Fields("MODULO").Value & "", Base, 1, 1)
-                Dim TA1 As String
-                TA1 = ""
+                Dim TestoAnnotazioni As String
+                TestoAnnotazioni = ""
                 If recD.EOF = False Then
                     If IsDBNull(recD.Fields("ANNOTAZIONI").Value) = False Then
-                        TA1 = recD.Fields("ANNOTAZIONI").Value
+                        TestoAnnotazioni = recD.Fields("ANNOTAZIONI").Value
                     Else
-                        TA1 = ""
+                        TestoAnnotazioni = ""
                     End If
                 End If
 
@@ -980,15 +980,15 @@ Partial Public Class clsStampaModelloSintetico
 
                 ' Progressivo and module come from the G1 row, and the tax code from the recipient
                 ' row.
-                Call CreaFoglio6(TA1, recF2.Fields("PROGRESSIVO").Value, recF2.Fields("MODULO").Value, rec.Fields("CF").Value)
+                Call CreaFoglio6(TestoAnnotazioni, recF2.Fields("PROGRESSIVO").Value, recF2.Fields("MODULO").Value, rec.Fields("CF").Value)
                 recF2.MoveNext()
 
             End While
             recF2.Close()
             recF2 = Nothing
-            ' Treg2 is reset for each recipient and set by the first H row. It decides whether
+            ' HaRigheH is reset for each recipient and set by the first H row. It decides whether
             ' pages 9 and 10 are needed.
-            Treg2 = False
+            HaRigheH = False
             'Modulo H  Firme
             recF2 = New ADODB.Recordset
             ' H rows are read per recipient in MODULO order. Each row gives one page 7.
@@ -996,7 +996,7 @@ Partial Public Class clsStampaModelloSintetico
 
             While Not recF2.EOF
 
-                Treg2 = True
+                HaRigheH = True
 
                 SvuotaCampi(myF7, 1, myF7.Length - 1)
 
@@ -1163,7 +1163,7 @@ Partial Public Class clsStampaModelloSintetico
 
             ' When the recipient has no H rows, pages 9 and 10 are printed instead of page 7. They
             ' use the page 1 data and the split recipient tax code.
-            If Treg2 = False Then
+            If HaRigheH = False Then
 
                 Call CreaFoglio9(myF1)
                 Call CreaFoglio10(CFSPEZZATO)
@@ -1175,42 +1175,42 @@ Partial Public Class clsStampaModelloSintetico
             recD.Open("SELECT * FROM L WHERE ID=" & Idc & " AND CodiceAz='" & CodiceAzienda & "' AND PROGRESSIVO=" & rec.Fields("PROGRESSIVO").Value & " ORDER BY MODULO", Base, 1, 1)
 
             While Not recD.EOF
-                SvuotaCampi(F6, 1, F6.Length)
+                SvuotaCampi(myF8, 1, myF8.Length)
                 ' In each block of a hundred, fields 14 to 18 are skipped and fields 1 to 13 and
                 ' 19 to 21 are read. The same pattern applies to 101 to 121, 201 to 221, 301 to
                 ' 321 and 401 to 421.
                 For I = 1 To 21
                     If I < 14 Or I > 18 Then
-                        F6(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
+                        myF8(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
                     End If
                 Next
 
                 For I = 101 To 121
                     If I < 114 Or I > 118 Then
-                        F6(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
+                        myF8(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
                     End If
                 Next
 
                 For I = 201 To 221
                     If I < 214 Or I > 218 Then
-                        F6(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
+                        myF8(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
                     End If
                 Next
 
                 For I = 301 To 321
                     If I < 314 Or I > 318 Then
-                        F6(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
+                        myF8(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
                     End If
                 Next
 
                 For I = 401 To 421
                     If I < 414 Or I > 418 Then
-                        F6(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
+                        myF8(I) = recD.Fields("LB001" & Format(I, "000").ToString).Value
                     End If
                 Next
 
                 ' Progressivo and module here come from the L row, not from G1.
-                Call CreaFoglio8(F6, recD.Fields("PROGRESSIVO").Value, recD.Fields("MODULO").Value, rec.Fields("CF").Value)
+                Call CreaFoglio8(myF8, recD.Fields("PROGRESSIVO").Value, recD.Fields("MODULO").Value, rec.Fields("CF").Value)
 
                 recD.MoveNext()
             End While

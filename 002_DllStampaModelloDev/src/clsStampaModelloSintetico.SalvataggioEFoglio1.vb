@@ -19,9 +19,9 @@ Partial Public Class clsStampaModelloSintetico
         Dim numero As Integer = 1
         Dim Nome As String = ""
         Dim Dir As String
-        Dim X As String
+        Dim PrimoNomeFile As String
 
-        X = NomeFile
+        PrimoNomeFile = NomeFile
 
         If Len(NomeFile) = 0 Then
             NomeFile = Desktop & "\" & "Modello_CU_2023" & ".pdf"
@@ -36,16 +36,16 @@ Partial Public Class clsStampaModelloSintetico
         End If
 
 
-        ' Each candidate name is rebuilt from X, the first path, so suffixes never stack:
+        ' Each candidate name is rebuilt from PrimoNomeFile, the first path, so suffixes never stack:
         ' "Modello_CU_2023.pdf" is tried first, then "Modello_CU_2023- Copia(1).pdf", then
         ' "Copia(2)", and so on until a free name is found.
-        X = NomeFile
+        PrimoNomeFile = NomeFile
         Do While System.IO.File.Exists(NomeFile)
-            Nome = System.IO.Path.GetFileName(X)
+            Nome = System.IO.Path.GetFileName(PrimoNomeFile)
             ' Replace is case-sensitive here, so only a lowercase ".pdf" is removed; every
             ' occurrence in the name is removed, not just the extension.
             Nome = Replace(Nome, ".pdf", "")
-            Dir = System.IO.Path.GetDirectoryName(X) & "\"
+            Dir = System.IO.Path.GetDirectoryName(PrimoNomeFile) & "\"
 
             NomeFile = Dir & Nome & "- Copia" & "(" & numero & ")" & ".pdf"
             numero = numero + 1
@@ -158,14 +158,14 @@ ProxS:
     ''' ByVal.
     ''' </summary>
     Public Sub CreaFoglio1(ByVal Dato() As String)
-        Dim pdfDocumentPrincipale As DevExpress.Pdf.PdfDocumentProcessor
-        pdfDocumentPrincipale = New DevExpress.Pdf.PdfDocumentProcessor()
-        pdfDocumentPrincipale.LoadDocument(PathModelli & "\" & "1" & ".pdf")
+        Dim pdfFoglio1 As DevExpress.Pdf.PdfDocumentProcessor
+        pdfFoglio1 = New DevExpress.Pdf.PdfDocumentProcessor()
+        pdfFoglio1.LoadDocument(PathModelli & "\" & "1" & ".pdf")
         Dim gr As PdfGraphics
-        gr = pdfDocumentPrincipale.CreateGraphics()
+        gr = pdfFoglio1.CreateGraphics()
 
         Dim lastPage As PdfPage
-        With pdfDocumentPrincipale.Document.Pages
+        With pdfFoglio1.Document.Pages
             ' All text is drawn on the last page of template "1.pdf".
             lastPage = .Item(.Count - 1)
         End With
@@ -343,11 +343,11 @@ ProxS:
         ' and the save after it.
         gr.AddToPageForeground(lastPage)
 
-        ' SalvaFile closes pdfDocumentPrincipale and appends the page to the main PDF.
-        SalvaFile(pdfDocumentPrincipale)
+        ' SalvaFile closes pdfFoglio1 and appends the page to the main PDF.
+        SalvaFile(pdfFoglio1)
         gr.Dispose()
         fontModello.Dispose()
-        pdfDocumentPrincipale.Dispose()
+        pdfFoglio1.Dispose()
 
 
     End Sub
