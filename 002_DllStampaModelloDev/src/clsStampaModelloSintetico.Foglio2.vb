@@ -11,9 +11,9 @@ Partial Public Class clsStampaModelloSintetico
     ''' caller sees those changes because arrays share their elements.
     ''' </summary>
     Public Sub CreaFoglio2(ByVal Dato() As String, ByVal PROGRESSIVO As String, ByVal MODULO As String, ByVal CF As String)
-        Dim SETTORE, UPB As String
-        SETTORE = ""
-        UPB = ""
+        Dim Modulo1, Modulo2 As String
+        Modulo1 = ""
+        Modulo2 = ""
 
 
         Dim documentProcessor As PdfDocumentProcessor
@@ -52,23 +52,23 @@ Partial Public Class clsStampaModelloSintetico
         ' x=560. A single character goes alone into the right-hand box at x=560. An empty MODULO
         ' or one longer than two characters leaves both boxes blank.
         If Len(MODULO) = 2 Then
-            SETTORE = Mid(MODULO, 1, 1)
-            UPB = Mid(MODULO, 2, 1)
+            Modulo1 = Mid(MODULO, 1, 1)
+            Modulo2 = Mid(MODULO, 2, 1)
 
 
             point = New PointF(544, 27)
             converted = ConvertCoordinates(point, pg, 96, 96) 'easy-peasy
-            graphics.DrawString(SETTORE, stringFont, textBrush, converted)
+            graphics.DrawString(Modulo1, stringFont, textBrush, converted)
 
             point = New PointF(560, 27)
             converted = ConvertCoordinates(point, pg, 96, 96) 'easy-peasy
-            graphics.DrawString(UPB, stringFont, textBrush, converted)
+            graphics.DrawString(Modulo2, stringFont, textBrush, converted)
         Else
             If Len(MODULO) = 1 Then
-                SETTORE = Mid(MODULO, 1, 1)
+                Modulo1 = Mid(MODULO, 1, 1)
                 point = New PointF(560, 27)
                 converted = ConvertCoordinates(point, pg, 96, 96) 'easy-peasy
-                graphics.DrawString(SETTORE, stringFont, textBrush, converted)
+                graphics.DrawString(Modulo1, stringFont, textBrush, converted)
             End If
 
 
