@@ -14,7 +14,6 @@ Partial Public Class clsStampaModelloOrdinario
         Dim Modulop1 As String = ""
         Dim Modulop2 As String = ""
         Dim pdfprocessor As New PdfDocumentProcessor
-        ' The file read is 6.pdf inside the folder held in PathModelli.
         pdfprocessor.LoadDocument(PathModelli & "\6.pdf")
         Dim gr As PdfGraphics = pdfprocessor.CreateGraphics()
         Dim pdfpages As IList(Of PdfPage) = pdfprocessor.Document.Pages
